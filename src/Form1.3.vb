@@ -18,6 +18,9 @@ Imports System.Management
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
+    Dim bdisableTxtBoxEvents As Boolean
+    Dim blimitmessage As Boolean
+
     Function CheckIfGCExists(ByVal gcpath As String) As Boolean
         Feedback.Visible = True
         Feedback.Text = "Checking Exchange store for existence of " & gcpath

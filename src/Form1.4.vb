@@ -7,7 +7,7 @@ Imports Microsoft.Exchange.WebServices.Autodiscover
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private ArlistUserCals As ArrayList
+    Private ArlistUserCals As New ArrayList
 
     Public Sub extractDistlist(ByVal service As ExchangeService)
         Dim results As FindItemsResults(Of Item)

@@ -40,6 +40,8 @@ Partial Public Class Form1
     Friend WithEvents CheckBox6 As System.Windows.Forms.CheckBox
     Friend WithEvents CheckBox5 As System.Windows.Forms.CheckBox
 
+    Private clrSelectedText As Color = Color.Red
+
     Private Sub lBox_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles ListBox1.DrawItem
 
         ' Set a Boolean IsItemChecked for Items Hilighetd in ArlistUserCals
