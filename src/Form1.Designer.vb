@@ -53,6 +53,9 @@ Partial Class Form1
         Me.Label22 = New System.Windows.Forms.Label()
         Me.Label23 = New System.Windows.Forms.Label()
         Me.TextBox15 = New System.Windows.Forms.TextBox()
+        Me.Label14 = New System.Windows.Forms.Label()
+        Me.RadioButton4 = New System.Windows.Forms.RadioButton()
+        Me.RadioButton6 = New System.Windows.Forms.RadioButton()
         Me.Feedback = New System.Windows.Forms.TextBox()
         Me.Label19 = New System.Windows.Forms.Label()
         Me.Label17 = New System.Windows.Forms.Label()
@@ -81,9 +84,6 @@ Partial Class Form1
         Me.TextBox18 = New System.Windows.Forms.TextBox()
         Me.Label24 = New System.Windows.Forms.Label()
         Me.NumericUpDown1 = New System.Windows.Forms.NumericUpDown()
-        Me.Label14 = New System.Windows.Forms.Label()
-        Me.RadioButton4 = New System.Windows.Forms.RadioButton()
-        Me.RadioButton6 = New System.Windows.Forms.RadioButton()
         Me.CheckBox5 = New System.Windows.Forms.CheckBox()
         Me.CheckBox6 = New System.Windows.Forms.CheckBox()
         Me.Label20 = New System.Windows.Forms.Label()
@@ -352,9 +352,12 @@ Partial Class Form1
         Me.Panel1.Controls.Add(Me.Label22)
         Me.Panel1.Controls.Add(Me.Label23)
         Me.Panel1.Controls.Add(Me.TextBox15)
+        Me.Panel1.Controls.Add(Me.Label14)
+        Me.Panel1.Controls.Add(Me.RadioButton4)
+        Me.Panel1.Controls.Add(Me.RadioButton6)
         Me.Panel1.Location = New System.Drawing.Point(390, 528)
         Me.Panel1.Name = "Panel1"
-        Me.Panel1.Size = New System.Drawing.Size(365, 110)
+        Me.Panel1.Size = New System.Drawing.Size(365, 115)
         Me.Panel1.TabIndex = 26
         '
         'Label22
@@ -380,6 +383,33 @@ Partial Class Form1
         Me.TextBox15.Name = "TextBox15"
         Me.TextBox15.Size = New System.Drawing.Size(355, 20)
         Me.TextBox15.TabIndex = 2
+        '
+        'Label14
+        '
+        Me.Label14.AutoSize = True
+        Me.Label14.Location = New System.Drawing.Point(3, 95)
+        Me.Label14.Name = "Label14"
+        Me.Label14.Size = New System.Drawing.Size(55, 13)
+        Me.Label14.TabIndex = 3
+        Me.Label14.Text = "Logging:"
+        '
+        'RadioButton4
+        '
+        Me.RadioButton4.Location = New System.Drawing.Point(90, 93)
+        Me.RadioButton4.Name = "RadioButton4"
+        Me.RadioButton4.Size = New System.Drawing.Size(85, 17)
+        Me.RadioButton4.TabIndex = 4
+        Me.RadioButton4.Text = "Text file"
+        Me.RadioButton4.UseVisualStyleBackColor = True
+        '
+        'RadioButton6
+        '
+        Me.RadioButton6.Location = New System.Drawing.Point(180, 93)
+        Me.RadioButton6.Name = "RadioButton6"
+        Me.RadioButton6.Size = New System.Drawing.Size(85, 17)
+        Me.RadioButton6.TabIndex = 5
+        Me.RadioButton6.Text = "None"
+        Me.RadioButton6.UseVisualStyleBackColor = True
         '
         'Feedback
         '
@@ -615,33 +645,6 @@ Partial Class Form1
         Me.NumericUpDown1.Size = New System.Drawing.Size(60, 20)
         Me.NumericUpDown1.TabIndex = 54
         '
-        'Label14
-        '
-        Me.Label14.AutoSize = True
-        Me.Label14.Location = New System.Drawing.Point(770, 452)
-        Me.Label14.Name = "Label14"
-        Me.Label14.Size = New System.Drawing.Size(55, 13)
-        Me.Label14.TabIndex = 55
-        Me.Label14.Text = "Logging:"
-        '
-        'RadioButton4
-        '
-        Me.RadioButton4.Location = New System.Drawing.Point(830, 450)
-        Me.RadioButton4.Name = "RadioButton4"
-        Me.RadioButton4.Size = New System.Drawing.Size(85, 17)
-        Me.RadioButton4.TabIndex = 56
-        Me.RadioButton4.Text = "Text file"
-        Me.RadioButton4.UseVisualStyleBackColor = True
-        '
-        'RadioButton6
-        '
-        Me.RadioButton6.Location = New System.Drawing.Point(920, 450)
-        Me.RadioButton6.Name = "RadioButton6"
-        Me.RadioButton6.Size = New System.Drawing.Size(85, 17)
-        Me.RadioButton6.TabIndex = 57
-        Me.RadioButton6.Text = "None"
-        Me.RadioButton6.UseVisualStyleBackColor = True
-        '
         'CheckBox5
         '
         Me.CheckBox5.Checked = True
@@ -649,7 +652,7 @@ Partial Class Form1
         Me.CheckBox5.Location = New System.Drawing.Point(770, 478)
         Me.CheckBox5.Name = "CheckBox5"
         Me.CheckBox5.Size = New System.Drawing.Size(125, 17)
-        Me.CheckBox5.TabIndex = 58
+        Me.CheckBox5.TabIndex = 55
         Me.CheckBox5.Text = "Import all users"
         Me.CheckBox5.UseVisualStyleBackColor = True
         '
@@ -658,7 +661,7 @@ Partial Class Form1
         Me.CheckBox6.Location = New System.Drawing.Point(900, 478)
         Me.CheckBox6.Name = "CheckBox6"
         Me.CheckBox6.Size = New System.Drawing.Size(170, 17)
-        Me.CheckBox6.TabIndex = 59
+        Me.CheckBox6.TabIndex = 56
         Me.CheckBox6.Text = "Import the selected users"
         Me.CheckBox6.UseVisualStyleBackColor = True
         '
@@ -668,7 +671,7 @@ Partial Class Form1
         Me.Label20.Location = New System.Drawing.Point(770, 505)
         Me.Label20.Name = "Label20"
         Me.Label20.Size = New System.Drawing.Size(75, 13)
-        Me.Label20.TabIndex = 60
+        Me.Label20.TabIndex = 57
         Me.Label20.Text = "Past days:"
         '
         'TextBox13
@@ -676,7 +679,7 @@ Partial Class Form1
         Me.TextBox13.Location = New System.Drawing.Point(850, 502)
         Me.TextBox13.Name = "TextBox13"
         Me.TextBox13.Size = New System.Drawing.Size(40, 20)
-        Me.TextBox13.TabIndex = 61
+        Me.TextBox13.TabIndex = 58
         '
         'Label21
         '
@@ -684,7 +687,7 @@ Partial Class Form1
         Me.Label21.Location = New System.Drawing.Point(770, 530)
         Me.Label21.Name = "Label21"
         Me.Label21.Size = New System.Drawing.Size(75, 13)
-        Me.Label21.TabIndex = 62
+        Me.Label21.TabIndex = 59
         Me.Label21.Text = "Future days:"
         '
         'TextBox14
@@ -692,14 +695,14 @@ Partial Class Form1
         Me.TextBox14.Location = New System.Drawing.Point(850, 527)
         Me.TextBox14.Name = "TextBox14"
         Me.TextBox14.Size = New System.Drawing.Size(40, 20)
-        Me.TextBox14.TabIndex = 63
+        Me.TextBox14.TabIndex = 60
         '
         'Button7
         '
         Me.Button7.Location = New System.Drawing.Point(910, 502)
         Me.Button7.Name = "Button7"
         Me.Button7.Size = New System.Drawing.Size(90, 45)
-        Me.Button7.TabIndex = 64
+        Me.Button7.TabIndex = 61
         Me.Button7.Text = "Start import"
         Me.Button7.UseVisualStyleBackColor = True
         '
@@ -709,7 +712,7 @@ Partial Class Form1
         Me.Label25.Location = New System.Drawing.Point(770, 565)
         Me.Label25.Name = "Label25"
         Me.Label25.Size = New System.Drawing.Size(75, 13)
-        Me.Label25.TabIndex = 65
+        Me.Label25.TabIndex = 62
         Me.Label25.Text = "License key:"
         '
         'TextBox16
@@ -717,7 +720,7 @@ Partial Class Form1
         Me.TextBox16.Location = New System.Drawing.Point(850, 562)
         Me.TextBox16.Name = "TextBox16"
         Me.TextBox16.Size = New System.Drawing.Size(220, 20)
-        Me.TextBox16.TabIndex = 66
+        Me.TextBox16.TabIndex = 63
         '
         'Label30
         '
@@ -725,7 +728,7 @@ Partial Class Form1
         Me.Label30.Location = New System.Drawing.Point(770, 590)
         Me.Label30.Name = "Label30"
         Me.Label30.Size = New System.Drawing.Size(80, 13)
-        Me.Label30.TabIndex = 67
+        Me.Label30.TabIndex = 64
         Me.Label30.Text = "License e-mail:"
         '
         'TextBox19
@@ -733,14 +736,14 @@ Partial Class Form1
         Me.TextBox19.Location = New System.Drawing.Point(850, 587)
         Me.TextBox19.Name = "TextBox19"
         Me.TextBox19.Size = New System.Drawing.Size(220, 20)
-        Me.TextBox19.TabIndex = 68
+        Me.TextBox19.TabIndex = 65
         '
         'Button13
         '
         Me.Button13.Location = New System.Drawing.Point(770, 620)
         Me.Button13.Name = "Button13"
         Me.Button13.Size = New System.Drawing.Size(150, 23)
-        Me.Button13.TabIndex = 69
+        Me.Button13.TabIndex = 66
         Me.Button13.Text = "Category list >>"
         Me.Button13.UseVisualStyleBackColor = True
         '
@@ -749,7 +752,7 @@ Partial Class Form1
         Me.Label26.Location = New System.Drawing.Point(1110, 10)
         Me.Label26.Name = "Label26"
         Me.Label26.Size = New System.Drawing.Size(220, 300)
-        Me.Label26.TabIndex = 70
+        Me.Label26.TabIndex = 67
         Me.Label26.Text = "Categories: one category per line. The service gives the appointments it copies these categories. Tick the box below to remove all other categories."
         '
         'TextBox17
@@ -759,14 +762,14 @@ Partial Class Form1
         Me.TextBox17.Location = New System.Drawing.Point(1110, 320)
         Me.TextBox17.Name = "TextBox17"
         Me.TextBox17.Size = New System.Drawing.Size(220, 250)
-        Me.TextBox17.TabIndex = 71
+        Me.TextBox17.TabIndex = 68
         '
         'CheckBox3
         '
         Me.CheckBox3.Location = New System.Drawing.Point(1110, 580)
         Me.CheckBox3.Name = "CheckBox3"
         Me.CheckBox3.Size = New System.Drawing.Size(220, 17)
-        Me.CheckBox3.TabIndex = 72
+        Me.CheckBox3.TabIndex = 69
         Me.CheckBox3.Text = "Delete other categories"
         Me.CheckBox3.UseVisualStyleBackColor = True
         '
@@ -800,9 +803,6 @@ Partial Class Form1
         Me.Controls.Add(Me.Label20)
         Me.Controls.Add(Me.CheckBox6)
         Me.Controls.Add(Me.CheckBox5)
-        Me.Controls.Add(Me.RadioButton6)
-        Me.Controls.Add(Me.RadioButton4)
-        Me.Controls.Add(Me.Label14)
         Me.Controls.Add(Me.NumericUpDown1)
         Me.Controls.Add(Me.Label24)
         Me.Controls.Add(Me.TextBox18)
@@ -882,6 +882,9 @@ Partial Class Form1
     Friend WithEvents Button3 As System.Windows.Forms.Button
     Friend WithEvents Label5 As System.Windows.Forms.Label
     Friend WithEvents Button8 As System.Windows.Forms.Button
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents RadioButton4 As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton6 As System.Windows.Forms.RadioButton
     Friend WithEvents Button9 As System.Windows.Forms.Button
     Friend WithEvents Label6 As System.Windows.Forms.Label
     Friend WithEvents Label7 As System.Windows.Forms.Label
@@ -897,9 +900,6 @@ Partial Class Form1
     Friend WithEvents TextBox11 As System.Windows.Forms.TextBox
     Friend WithEvents Label13 As System.Windows.Forms.Label
     Friend WithEvents TextBox12 As System.Windows.Forms.TextBox
-    Friend WithEvents Label14 As System.Windows.Forms.Label
-    Friend WithEvents RadioButton4 As System.Windows.Forms.RadioButton
-    Friend WithEvents RadioButton6 As System.Windows.Forms.RadioButton
     Friend WithEvents Button7 As System.Windows.Forms.Button
     Friend WithEvents Timer1 As System.Windows.Forms.Timer
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip

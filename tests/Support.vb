@@ -31,11 +31,16 @@ Public Module Support
 
     ''' <summary>Lets the message loop run for the given time, so timers tick.</summary>
     Public Sub Pump(ByVal milliseconds As Integer)
+        PumpUntil(Function() False, milliseconds)
+    End Sub
+
+    ''' <summary>Lets the message loop run until the condition holds or the time is up.</summary>
+    Public Sub PumpUntil(ByVal condition As Func(Of Boolean), Optional ByVal milliseconds As Integer = 6000)
         Dim until As Date = Now.AddMilliseconds(milliseconds)
-        Do
+        Do Until condition() OrElse Now > until
             Application.DoEvents()
             Thread.Sleep(20)
-        Loop While Now < until
+        Loop
     End Sub
 
 End Module
