@@ -10,8 +10,6 @@ Partial Public NotInheritable Class SettingsForm
     Private _exchangeVersion As String
     Private _isSending As Boolean
 
-    Public Declare Ansi Function WritePrivateProfileStringA Lib "kernel32" (ByVal section As String, ByVal key As String, ByVal value As String, ByVal fileName As String) As Long
-
     Public Function ConnectToExchange(ByVal service As ExchangeService, ByVal mailbox As String) As Boolean
         Try
             lb_status.Text = "Autodiscovering Exchange URL"

@@ -10,8 +10,6 @@ Partial Public NotInheritable Class SettingsForm
     Private _isDirty As Boolean
     Private _isBusy As Boolean
 
-    Public Declare Ansi Function WritePrivateProfileStringA Lib "kernel32" (ByVal lpAppName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Long
-
     Public Sub LoadFromIni(ByVal section As String)
         _isBusy = True
 

@@ -5,12 +5,6 @@ Partial Public NotInheritable Class SettingsForm
     Private _isLoading As Boolean
     Private _isUpdatingRadios As Boolean
 
-    ''' <summary>
-    ''' Passing Nothing as keyValue makes Windows delete that key from the file. This method uses
-    ''' this for every removal.
-    ''' </summary>
-    Public Declare Function WritePrivateProfileStringA Lib "kernel32" Alias "WritePrivateProfileStringA" (ByVal sectionName As String, ByVal keyName As String, ByVal keyValue As String, ByVal fileName As String) As Long
-
     Private Sub HandleRemoveClick(sender As Object, e As EventArgs)
 
         Console.WriteLine(ResourceStrings.GetString(-733523522) & Now)
