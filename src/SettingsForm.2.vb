@@ -163,7 +163,7 @@ Partial Public NotInheritable Class SettingsForm
                     VerifyMailboxAccess = False
                     Exit Function
                 End If
-                If folder.FolderClass = "IPF.Calendar" Then
+                If folder.FolderClass = "IPF.Appointment" Then
                     If folder.EffectiveRights < 63 Then
                         lb_status.Text = "No delegated permissions"
                         lb_status.Refresh()
