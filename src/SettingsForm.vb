@@ -128,8 +128,8 @@ Partial Public NotInheritable Class SettingsForm
             '***Add a group selected to the group in the process.
             memberCount = CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522151) & processIndex), Integer)
             ' Appends the group at count + 1, then stores the new count.
-            IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & processIndex, CStr(memberCount + 1)) = groupIndex
-            IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522151) & processIndex) = CStr(memberCount + 1)
+            IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & processIndex, CStr(memberCount + 1), groupIndex)
+            IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522151) & processIndex, CStr(memberCount + 1))
 NextSelection:
         Next
 
@@ -140,14 +140,14 @@ NextSelection:
         For slotIndex = 1 To CInt(memberCountText)
             memberValue = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & processIndex, CStr(slotIndex))
             If memberValue <> String.Empty Then
-                IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & processIndex, CStr(nextSlot)) = memberValue
+                IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & processIndex, CStr(nextSlot), memberValue)
                 ' Clears the old key only when the value actually moved. When slotIndex equals
                 ' nextSlot, clearing would erase the value just written.
-                If slotIndex <> nextSlot Then IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & processIndex, CStr(slotIndex)) = Nothing
+                If slotIndex <> nextSlot Then IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & processIndex, CStr(slotIndex), Nothing)
                 nextSlot = nextSlot + 1
             End If
         Next
-        IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522151) & processIndex) = CStr(nextSlot - 1)
+        IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522151) & processIndex, CStr(nextSlot - 1))
         RefreshCheckedItems()
         ClearStartupFlag()
 
@@ -225,14 +225,14 @@ NextSelection:
 
                 If groupKey = String.Empty Then
                 Else
-                    IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & processIndex, CStr(nextSlot)) = groupKey
+                    IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & processIndex, CStr(nextSlot), groupKey)
 
-                    If slotIndex <> nextSlot Then IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & processIndex, CStr(slotIndex)) = Nothing
+                    If slotIndex <> nextSlot Then IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & processIndex, CStr(slotIndex), Nothing)
                     nextSlot = nextSlot + 1
                 End If
             Next
 
-            IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522151) & processIndex) = CStr(nextSlot - 1)
+            IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522151) & processIndex, CStr(nextSlot - 1))
 
             RefreshCheckedItems()
 
@@ -254,7 +254,7 @@ NextSelection:
 
         ' Saves the chosen path in an INI file in the startup folder, then reloads every setting
         ' from the new file.
-        IniFile.IniValue(Application.StartupPath & ResourceStrings.GetString(-733522704), ResourceStrings.GetString(-733522719), ResourceStrings.GetString(-733522737)) = SetOptionButtonB.Text
+        IniFile.IniValue(Application.StartupPath & ResourceStrings.GetString(-733522704), ResourceStrings.GetString(-733522719), ResourceStrings.GetString(-733522737), SetOptionButtonB.Text)
         LoadSettings()
         Return
 
@@ -315,10 +315,10 @@ NextSelection:
             Next
             'end of doubling up
 
-            IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522074) & processIndex, CStr(assignedCount + 1)) = CStr(groupIndex)
+            IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522074) & processIndex, CStr(assignedCount + 1), CStr(groupIndex))
             ' The count is raised only after the new key is written, so the count never points
             ' past the last written slot.
-            IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522074) & processIndex) = CStr(assignedCount + 1)
+            IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522074) & processIndex, CStr(assignedCount + 1))
 
         End If
 
@@ -345,7 +345,7 @@ NextSelection:
                     WritePrivateProfileStringA(sectionName, keyName, keyValue, _iniPath)
 
                     If CType(shiftedValue, Double) > 0 Then
-                        IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522074) & processIndex, nextSlot) = shiftedValue
+                        IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522074) & processIndex, nextSlot, shiftedValue)
                         nextSlot = CStr(CType(nextSlot, Double) + 1)
                     End If
                 Next
@@ -356,7 +356,7 @@ NextSelection:
                 sectionName = ResourceStrings.GetString(-733522074) & processIndex : keyName = CStr(assignedCount) : keyValue = Nothing
                 WritePrivateProfileStringA(sectionName, keyName, keyValue, _iniPath)
 
-                If position > 0 Then IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522074) & processIndex) = CStr(CType(nextSlot, Double) - 1)
+                If position > 0 Then IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522074) & processIndex, CStr(CType(nextSlot, Double) - 1))
 
             End If
         End If
@@ -445,19 +445,19 @@ NextSelection:
         If _isUpdatingRadios = True Then Exit Sub
         Select Case mode
             Case 1
-                IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733523257), ResourceStrings.GetString(-733523143)) = ResourceStrings.GetString(-733522525)
-                IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733523257), ResourceStrings.GetString(-733523159)) = ResourceStrings.GetString(-733523170)
-                IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733523257), ResourceStrings.GetString(-733523182)) = ResourceStrings.GetString(-733523170)
+                IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733523257), ResourceStrings.GetString(-733523143), ResourceStrings.GetString(-733522525))
+                IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733523257), ResourceStrings.GetString(-733523159), ResourceStrings.GetString(-733523170))
+                IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733523257), ResourceStrings.GetString(-733523182), ResourceStrings.GetString(-733523170))
 
             Case 2
-                IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733523257), ResourceStrings.GetString(-733523159)) = ResourceStrings.GetString(-733522525)
-                IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733523257), ResourceStrings.GetString(-733523143)) = ResourceStrings.GetString(-733523170)
-                IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733523257), ResourceStrings.GetString(-733523182)) = ResourceStrings.GetString(-733523170)
+                IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733523257), ResourceStrings.GetString(-733523159), ResourceStrings.GetString(-733522525))
+                IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733523257), ResourceStrings.GetString(-733523143), ResourceStrings.GetString(-733523170))
+                IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733523257), ResourceStrings.GetString(-733523182), ResourceStrings.GetString(-733523170))
 
             Case 3
-                IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733523257), ResourceStrings.GetString(-733523182)) = ResourceStrings.GetString(-733522525)
-                IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733523257), ResourceStrings.GetString(-733523143)) = ResourceStrings.GetString(-733523170)
-                IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733523257), ResourceStrings.GetString(-733523159)) = ResourceStrings.GetString(-733523170)
+                IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733523257), ResourceStrings.GetString(-733523182), ResourceStrings.GetString(-733522525))
+                IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733523257), ResourceStrings.GetString(-733523143), ResourceStrings.GetString(-733523170))
+                IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733523257), ResourceStrings.GetString(-733523159), ResourceStrings.GetString(-733523170))
         End Select
     End Sub
 
@@ -480,7 +480,7 @@ NextSelection:
     Private Sub OnSettingTextChanged(sender As Object, e As EventArgs)
         ' Prevents the text from being written back while it is being loaded.
         If _isUpdatingRadios = True Then Exit Sub
-        IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733523257), ResourceStrings.GetString(-733523074)) = SettingTextBox.Text
+        IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733523257), ResourceStrings.GetString(-733523074), SettingTextBox.Text)
     End Sub
 
 End Class
