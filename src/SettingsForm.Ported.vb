@@ -1,0 +1,278 @@
+' SettingsForm's methods that were lost with the block the first commit is missing, ported from
+' their Form1 twins (fillGClist, fillUSRlist, fillmemberlist, loadForm + the tail of Form1_Load,
+' InformEGCtoLoadUserlist, Button1/3/4_Click, ListBox1/2 SelectedIndexChanged and LostFocus,
+' TextBox2/3_Leave) and written with the ResourceStrings ids the form uses for the same data.
+Partial Public NotInheritable Class SettingsForm
+    Inherits System.Windows.Forms.Form
+
+    Public Sub LoadSettings()
+        _isUpdatingRadios = True
+        Try
+            LoadSettings2()
+            LoadCheckboxStates()
+
+            EntityRootTextBox.Text = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522587), ResourceStrings.GetString(-733522600))
+            ' A stored password that has to be decoded is not shown.
+            If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522619), ResourceStrings.GetString(-733522513)) = ResourceStrings.GetString(-733522525) Then
+                EntityNameTextBox.Text = String.Empty
+            Else
+                EntityNameTextBox.Text = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522587), ResourceStrings.GetString(-733522551))
+            End If
+
+            If CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452))) = 0 Then
+                IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452), CStr(0))
+            End If
+            ReloadPrimaryList()
+            ReloadSecondaryList()
+            PhoneButton.Visible = False
+            DetailsPanel.Visible = False
+            Me.MaximizeBox = False
+            SearchTextBox.Text = ResourceStrings.GetString(-733522466)
+
+            ' No control sets the version any more; it can only come from the file. No id exists for
+            ' this section and key, so Form1's names serve.
+            _exchangeVersion = IniFile.IniValue(_iniPath, "ExchangeServer", "Version")
+
+            ' Stored values below 5, including none, become 30.
+            If CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522432), ResourceStrings.GetString(-733522321))) < 5 Then
+                GetIntervalControl().Value = 30
+            Else
+                GetIntervalControl().Value = CDec(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522432), ResourceStrings.GetString(-733522321)))
+            End If
+
+            GetPrimaryTextBox().Text = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522341), ResourceStrings.GetString(-733522358))
+            GetFifthTextBox().Text = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522245), ResourceStrings.GetString(-733522513))
+            GetSecondaryTextBox().Text = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522264), ResourceStrings.GetString(-733522283))
+            ' SaveCheckOption writes both states, so both are loaded.
+            GetPrimaryCheckBox().Checked = (IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522264), ResourceStrings.GetString(-733522294)) = ResourceStrings.GetString(-733522525))
+
+            ' Without a stored word the box shows the key's own word.
+            If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522185), ResourceStrings.GetString(-733522200)) <> String.Empty Then
+                GetServerAddressTextBox().Text = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522185), ResourceStrings.GetString(-733522200))
+            Else
+                GetServerAddressTextBox().Text = ResourceStrings.GetString(-733522200)
+            End If
+
+            GetLeaveTextBox().Text = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733526197), ResourceStrings.GetString(-733522417))
+
+            SetOptionButtonB.Text = _iniPath
+
+            GetSetting1TextBox().Text = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522748), ResourceStrings.GetString(-733522633))
+            GetSetting2TextBox().Text = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522748), ResourceStrings.GetString(-733522648))
+            If InStr(GetSetting1TextBox().Text, ResourceStrings.GetString(-733522665)) <> 0 Then GetSetting1TextBox().Text = CStr(0)
+            If InStr(GetSetting2TextBox().Text, ResourceStrings.GetString(-733522665)) <> 0 Then GetSetting2TextBox().Text = CStr(0)
+        Finally
+            _isUpdatingRadios = False
+        End Try
+    End Sub
+
+    Public Sub ReloadPrimaryList()
+        Dim processNumber As Integer
+        Dim processName As String
+
+        ProcessListBox.Items.Clear()
+        For processNumber = 1 To CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452)))
+            processName = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(processNumber))
+            ' Entries of five characters or fewer are skipped, so list positions need not match
+            ' INI numbers; callers look entries up by name.
+            If Len(processName) > 5 Then ProcessListBox.Items.Add(processName)
+        Next
+    End Sub
+
+    Public Sub ReloadSecondaryList()
+        Dim groupNumber As Integer
+        Dim groupName As String
+
+        AvailableGroupsListBox.Items.Clear()
+        For groupNumber = 1 To CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522058)))
+            groupName = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), CStr(groupNumber))
+            If Len(groupName) > 5 Then AvailableGroupsListBox.Items.Add(groupName)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Lists the members of the selected process and ticks those in its assignment section.
+    ''' _isLoading keeps OnItemCheck from writing the ticks back.
+    ''' </summary>
+    Public Sub RefreshCheckedItems()
+        _isLoading = True
+        Try
+            AssignedGroupsListBox.Items.Clear()
+            If ProcessListBox.SelectedIndex = -1 Then Exit Sub
+
+            Dim processText As String = ProcessListBox.Text
+            Dim processIndex, processNumber, slotIndex, listIndex, groupNumber, groupIndex As Integer
+            Dim groupKey, groupName As String
+
+            ' The process is matched without regard to case; if none matches, the sections for
+            ' number 0 are read.
+            processIndex = 0
+            For processNumber = 1 To CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452)))
+                If UCase(processText) = UCase(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(processNumber))) Then
+                    processIndex = processNumber
+                    Exit For
+                End If
+            Next
+
+            ' Members are stored as group numbers and shown by name.
+            For slotIndex = 1 To CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522151) & processIndex))
+                groupKey = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & processIndex, CStr(slotIndex))
+                If groupKey IsNot Nothing Then
+                    groupName = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), groupKey)
+                    If Len(groupName) > 0 Then AssignedGroupsListBox.Items.Add(groupName)
+                End If
+            Next
+
+            For listIndex = 0 To AssignedGroupsListBox.Items.Count - 1
+                ' The group number is found with a case-sensitive match.
+                groupIndex = 0
+                For groupNumber = 1 To CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522058)))
+                    If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), CStr(groupNumber)) = AssignedGroupsListBox.Items(listIndex) Then
+                        groupIndex = groupNumber
+                        Exit For
+                    End If
+                Next
+
+                For slotIndex = 1 To CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522074) & processIndex))
+                    If CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522074) & processIndex, CStr(slotIndex))) = groupIndex Then
+                        AssignedGroupsListBox.SetItemChecked(listIndex, True)
+                        Exit For
+                    End If
+                Next
+            Next
+        Finally
+            _isLoading = False
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Despite the name, it sets the reload signal, which the calendar service consumes. No id
+    ''' exists for this section and key, so Form1's names serve.
+    ''' </summary>
+    Public Sub ClearStartupFlag()
+        IniFile.IniValue(_iniPath, "Signal", "ReloadUsers", ResourceStrings.GetString(-733522525))
+    End Sub
+
+    Private Sub AddPrimaryItem(sender As Object, e As EventArgs)
+        ' The placeholder counts as no input; the message shows it as the example to follow.
+        If SearchTextBox.Text = ResourceStrings.GetString(-733522466) Then
+            MsgBox(ResourceStrings.GetString(-733522466))
+            Exit Sub
+        End If
+
+        Dim processCount As Integer = CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452)))
+        Dim processNumber As Integer
+        Dim exists As Boolean = False
+
+        ' Duplicates are skipped without regard to case.
+        For processNumber = 1 To processCount
+            If UCase(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(processNumber))) = UCase(SearchTextBox.Text) Then
+                exists = True
+                Exit For
+            End If
+        Next
+
+        If Not exists AndAlso Len(SearchTextBox.Text) > 5 Then
+            If VerifyMailboxAccess(SearchTextBox.Text) Then
+                IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(processCount + 1), SearchTextBox.Text)
+                ' Read back before the count is raised, so a write that did not land is never
+                ' listed; the message names the file that could not be written.
+                If UCase(Trim(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(processCount + 1)))) <> UCase(Trim(SearchTextBox.Text)) Then
+                    MsgBox(_iniPath)
+                    Exit Sub
+                End If
+                IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452), CStr(processCount + 1))
+            Else
+                ' The refused path stays in the status line for a moment.
+                lb_status.Text = SearchTextBox.Text
+                lb_status.Refresh()
+                Threading.Thread.Sleep(800)
+            End If
+        End If
+
+        ReloadPrimaryList()
+        SortIniEntries()
+        ClearStartupFlag()
+    End Sub
+
+    Private Sub AddSecondaryItem(sender As Object, e As EventArgs)
+        Dim groupCount As Integer = CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522058)))
+        Dim groupNumber As Integer
+        Dim exists As Boolean = False
+
+        ' Duplicates are matched exactly.
+        For groupNumber = 1 To groupCount
+            If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), CStr(groupNumber)) = ProfileTextBox.Text Then
+                exists = True
+                Exit For
+            End If
+        Next
+
+        If Not exists AndAlso Len(ProfileTextBox.Text) > 5 Then
+            IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), CStr(groupCount + 1), ProfileTextBox.Text)
+            IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522058), CStr(groupCount + 1))
+        End If
+
+        ReloadSecondaryList()
+        CompactIniEntries()
+        ClearStartupFlag()
+    End Sub
+
+    Private Sub RemovePrimaryItem(sender As Object, e As EventArgs)
+        If ProcessListBox.SelectedIndex > -1 Then
+            Dim processNumber As Integer
+            For processNumber = 1 To CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452)))
+                If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(processNumber)) = ProcessListBox.Items(ProcessListBox.SelectedIndex) Then
+                    ' The entry, its member and assignment sections and their counts go.
+                    WritePrivateProfileStringA(ResourceStrings.GetString(-733522230), CStr(processNumber), Nothing, _iniPath)
+                    WritePrivateProfileStringA(ResourceStrings.GetString(-733522169) & processNumber, Nothing, Nothing, _iniPath)
+                    WritePrivateProfileStringA(ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522151) & processNumber, Nothing, _iniPath)
+                    WritePrivateProfileStringA(ResourceStrings.GetString(-733522074) & processNumber, Nothing, Nothing, _iniPath)
+                    WritePrivateProfileStringA(ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522074) & processNumber, Nothing, _iniPath)
+                    Exit For
+                End If
+            Next
+            ReloadPrimaryList()
+            RefreshCheckedItems()
+            ' An emptied list takes its section and count with it.
+            If ProcessListBox.Items.Count = 0 Then
+                WritePrivateProfileStringA(ResourceStrings.GetString(-733522230), Nothing, Nothing, _iniPath)
+                WritePrivateProfileStringA(ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452), Nothing, _iniPath)
+            End If
+        End If
+        PhoneButton.Visible = False
+        SortIniEntries()
+        ClearStartupFlag()
+    End Sub
+
+    Private Sub OnCalendarSelectionChanged(sender As Object, e As EventArgs)
+        ' ShowSelectedPath, wired to the same event, reloads the members.
+        If ProcessListBox.SelectedIndex = -1 Then Exit Sub
+        If Len(CStr(ProcessListBox.Items(ProcessListBox.SelectedIndex))) > 5 Then PhoneButton.Visible = True
+    End Sub
+
+    Private Sub OnUserSelectionChanged(sender As Object, e As EventArgs)
+        If AvailableGroupsListBox.SelectedIndex = -1 Then Exit Sub
+        If Len(CStr(AvailableGroupsListBox.Items(AvailableGroupsListBox.SelectedIndex))) > 5 Then DetailsPanel.Visible = True
+        SelectMatchingEntry()
+    End Sub
+
+    Private Sub OnCalendarListLostFocus(sender As Object, e As EventArgs)
+        If ProcessListBox.SelectedIndex = -1 Then PhoneButton.Visible = False
+    End Sub
+
+    Private Sub OnUserListLostFocus(sender As Object, e As EventArgs)
+        If AvailableGroupsListBox.SelectedIndex = -1 Then DetailsPanel.Visible = False
+    End Sub
+
+    Private Sub SaveAdminEmail(sender As Object, e As EventArgs)
+        IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522587), ResourceStrings.GetString(-733522600), EntityRootTextBox.Text)
+    End Sub
+
+    Private Sub SaveAdminPassword(sender As Object, e As EventArgs)
+        ' A password stored encoded is left alone: the sources hold no encoder.
+        If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522619), ResourceStrings.GetString(-733522513)) = ResourceStrings.GetString(-733522525) Then Exit Sub
+        IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522587), ResourceStrings.GetString(-733522551), EntityNameTextBox.Text)
+    End Sub
+
+End Class
