@@ -10,8 +10,6 @@ Partial Public NotInheritable Class SettingsForm
     Private _exchangeVersion As String
     Private _isSending As Boolean
 
-    Public Declare Ansi Function WritePrivateProfileStringA Lib "kernel32" (ByVal section As String, ByVal key As String, ByVal value As String, ByVal fileName As String) As Long
-
     Public Function ConnectToExchange(ByVal service As ExchangeService, ByVal mailbox As String) As Boolean
         Try
             lb_status.Text = "Autodiscovering Exchange URL"
@@ -165,7 +163,7 @@ Partial Public NotInheritable Class SettingsForm
                     VerifyMailboxAccess = False
                     Exit Function
                 End If
-                If folder.FolderClass = "IPF.Calendar" Then
+                If folder.FolderClass = "IPF.Appointment" Then
                     If folder.EffectiveRights < 63 Then
                         lb_status.Text = "No delegated permissions"
                         lb_status.Refresh()
