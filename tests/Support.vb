@@ -17,6 +17,26 @@ Public Module Support
         Return config
     End Function
 
+    ''' <summary>The repository, four folders above the test output folder.</summary>
+    Public ReadOnly Property RepoRoot As String
+        Get
+            Return Path.GetFullPath(Path.Combine(Application.StartupPath, "..", "..", "..", ".."))
+        End Get
+    End Property
+
+    ''' <summary>A copy of the sample Exchange store in a temporary folder, named by EWS_STORE.</summary>
+    Public Function NewStore() As String
+        Dim source As String = Path.Combine(RepoRoot, "stubs", "Exchange", "sample-store")
+        Dim store As String = Path.Combine(Path.GetTempPath(), "store-" & Guid.NewGuid().ToString("N"))
+        For Each file As String In Directory.GetFiles(source, "*", SearchOption.AllDirectories)
+            Dim target As String = store & file.Substring(source.Length)
+            Directory.CreateDirectory(Path.GetDirectoryName(target))
+            IO.File.Copy(file, target)
+        Next
+        Environment.SetEnvironmentVariable("EWS_STORE", store)
+        Return store
+    End Function
+
     Public Function Ini(ByVal config As String, ByVal section As String, ByVal key As String) As String
         Return WindowsApplication1.INIWrapper.GetINIValue(config, section, key)
     End Function
