@@ -2,34 +2,10 @@
 ' sources, so each one is a blank (transparent) 16x16 placeholder.
 Public Module ImageResources
 
-    Public ReadOnly Property icon_new As Bitmap
-        Get
-            Return New Bitmap(16, 16)
-        End Get
-    End Property
-
-    Public ReadOnly Property HeaderPics3 As Bitmap
-        Get
-            Return New Bitmap(16, 16)
-        End Get
-    End Property
-
-    Public ReadOnly Property save_32 As Bitmap
-        Get
-            Return New Bitmap(16, 16)
-        End Get
-    End Property
-
-    Public ReadOnly Property note_forward As Bitmap
-        Get
-            Return New Bitmap(16, 16)
-        End Get
-    End Property
-
-    Public ReadOnly Property icon_minus As Bitmap
-        Get
-            Return New Bitmap(16, 16)
-        End Get
-    End Property
+    Public ReadOnly Property icon_new As New Bitmap(16, 16)
+    Public ReadOnly Property HeaderPics3 As New Bitmap(16, 16)
+    Public ReadOnly Property save_32 As New Bitmap(16, 16)
+    Public ReadOnly Property note_forward As New Bitmap(16, 16)
+    Public ReadOnly Property icon_minus As New Bitmap(16, 16)
 
 End Module
