@@ -14,14 +14,6 @@ Public Class Form1Tests
             "[Staff]", "HideWhenSubjectContains=secret", "ShowOnlyOOF=True")
     End Function
 
-    Private Shared Sub Raise(control As Control, eventMethod As String, args As EventArgs)
-        control.GetType().GetMethod(eventMethod, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, {args})
-    End Sub
-
-    Private Shared Sub PressEnter(box As TextBox)
-        Raise(box, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
-    End Sub
-
     Private Shared Function Field(form As Form1, name As String) As Object
         Return GetType(Form1).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form)
     End Function

@@ -50,27 +50,6 @@ Public Class SettingsFormTests
         Return form
     End Function
 
-    ''' <summary>A copy of the sample Exchange store, which EWS_STORE then names.</summary>
-    Private Shared Function NewStore() As String
-        Dim sample As String = Path.GetFullPath(Path.Combine(Application.StartupPath, "..", "..", "..", "..", "stubs", "Exchange", "sample-store"))
-        Dim store As String = Path.Combine(Path.GetTempPath(), "ews-" & Guid.NewGuid().ToString("N"))
-        For Each source As String In Directory.GetFiles(sample, "*", SearchOption.AllDirectories)
-            Dim target As String = store & source.Substring(sample.Length)
-            Directory.CreateDirectory(Path.GetDirectoryName(target))
-            File.Copy(source, target)
-        Next
-        Environment.SetEnvironmentVariable("EWS_STORE", store)
-        Return store
-    End Function
-
-    Private Shared Sub Raise(control As Control, eventMethod As String, args As EventArgs)
-        control.GetType().GetMethod(eventMethod, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, {args})
-    End Sub
-
-    Private Shared Sub PressEnter(box As TextBox)
-        Raise(box, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
-    End Sub
-
     Private Shared Function Texts(items As IEnumerable) As String()
         Return items.Cast(Of Object)().Select(Function(o) CStr(o)).ToArray()
     End Function

@@ -49,6 +49,15 @@ Public Module Support
         Return form
     End Function
 
+    ''' <summary>Raises a control's event through its protected On... method, as the control does.</summary>
+    Public Sub Raise(ByVal control As Control, ByVal eventMethod As String, ByVal args As EventArgs)
+        control.GetType().GetMethod(eventMethod, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, {args})
+    End Sub
+
+    Public Sub PressEnter(ByVal box As TextBox)
+        Raise(box, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
+    End Sub
+
     ''' <summary>Lets the message loop run for the given time, so timers tick.</summary>
     Public Sub Pump(ByVal milliseconds As Integer)
         PumpUntil(Function() False, milliseconds)
