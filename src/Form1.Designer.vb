@@ -194,6 +194,7 @@ Partial Class Form1
         Me.ListBox1.DrawMode = System.Windows.Forms.DrawMode.OwnerDrawFixed
         Me.ListBox1.HorizontalExtent = 500
         Me.ListBox1.HorizontalScrollbar = True
+        Me.ListBox1.ItemHeight = 16
         Me.ListBox1.Location = New System.Drawing.Point(150, 88)
         Me.ListBox1.Name = "ListBox1"
         Me.ListBox1.Size = New System.Drawing.Size(230, 225)
@@ -434,7 +435,7 @@ Partial Class Form1
         '
         Me.Label17.Location = New System.Drawing.Point(80, 675)
         Me.Label17.Name = "Label17"
-        Me.Label17.Size = New System.Drawing.Size(590, 13)
+        Me.Label17.Size = New System.Drawing.Size(590, 17)
         Me.Label17.TabIndex = 29
         Me.Label17.Text = ""
         '
@@ -724,12 +725,11 @@ Partial Class Form1
         '
         'Label30
         '
-        Me.Label30.AutoSize = True
         Me.Label30.Location = New System.Drawing.Point(770, 590)
         Me.Label30.Name = "Label30"
-        Me.Label30.Size = New System.Drawing.Size(80, 13)
+        Me.Label30.Size = New System.Drawing.Size(78, 28)
         Me.Label30.TabIndex = 64
-        Me.Label30.Text = "License e-mail:"
+        Me.Label30.Text = "License" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "e-mail:"
         '
         'TextBox19
         '
@@ -749,26 +749,24 @@ Partial Class Form1
         '
         'Label26
         '
-        Me.Label26.Location = New System.Drawing.Point(1110, 10)
+        Me.Label26.Location = New System.Drawing.Point(1120, 10)
         Me.Label26.Name = "Label26"
-        Me.Label26.Size = New System.Drawing.Size(220, 300)
+        Me.Label26.Size = New System.Drawing.Size(210, 300)
         Me.Label26.TabIndex = 67
-        Me.Label26.Text = "Categories: one category per line. The service gives the appointments it copies these categories. Tick the box below to remove all other categories."
+        Me.Label26.Text = "Categories: the service gives the appointments it copies these categories. Tick the box below to remove all other categories."
         '
         'TextBox17
         '
-        Me.TextBox17.Multiline = True
-        Me.TextBox17.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
-        Me.TextBox17.Location = New System.Drawing.Point(1110, 320)
+        Me.TextBox17.Location = New System.Drawing.Point(1120, 320)
         Me.TextBox17.Name = "TextBox17"
-        Me.TextBox17.Size = New System.Drawing.Size(220, 250)
+        Me.TextBox17.Size = New System.Drawing.Size(210, 20)
         Me.TextBox17.TabIndex = 68
         '
         'CheckBox3
         '
-        Me.CheckBox3.Location = New System.Drawing.Point(1110, 580)
+        Me.CheckBox3.Location = New System.Drawing.Point(1120, 580)
         Me.CheckBox3.Name = "CheckBox3"
-        Me.CheckBox3.Size = New System.Drawing.Size(220, 17)
+        Me.CheckBox3.Size = New System.Drawing.Size(210, 17)
         Me.CheckBox3.TabIndex = 69
         Me.CheckBox3.Text = "Delete other categories"
         Me.CheckBox3.UseVisualStyleBackColor = True
@@ -785,8 +783,6 @@ Partial Class Form1
         '
         'Form1
         '
-        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(1105, 700)
         Me.Controls.Add(Me.CheckBox3)
         Me.Controls.Add(Me.TextBox17)
