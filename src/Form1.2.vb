@@ -545,7 +545,7 @@ Partial Public Class Form1
                 For Each status As X509ChainStatus In chain.ChainStatus
                     If (certificate.Subject = certificate.Issuer) AndAlso
                                                        (status.Status = X509ChainStatusFlags.UntrustedRoot) Then
-                        ' Self-signed certificates with an untrusted root are valid. 
+                        ' A self-signed certificate with an untrusted root is refused below as well.
                         Continue For
                     Else
                         If status.Status <> X509ChainStatusFlags.NoError Then
@@ -557,10 +557,10 @@ Partial Public Class Form1
                 Next
             End If
 
-            ' When processing reaches this line, the only errors in the certificate chain are 
-            ' untrusted root errors for self-signed certificates. These certificates are valid
-            ' for default Exchange server installations, so return true.
-            Return True
+            ' When processing reaches this line, the only errors in the certificate chain are
+            ' untrusted root errors for self-signed certificates. The callback is process-wide, so
+            ' these are refused too unless the user ticked CheckBox2 to ignore certificate errors.
+            Return False
         Else
             ' In all other cases, return false.
             Return False

@@ -52,7 +52,8 @@ Partial Public Class Form1
                     Exit Function
                 End If
                 If gcfolder.FolderClass = "IPF.Appointment" Then
-                    If gcfolder.EffectiveRights <> (EffectiveRights.CreateAssociated Or EffectiveRights.CreateContents Or EffectiveRights.CreateHierarchy Or EffectiveRights.Delete Or EffectiveRights.Modify Or EffectiveRights.Read) Then
+                    Dim ownerRights As EffectiveRights = EffectiveRights.CreateAssociated Or EffectiveRights.CreateContents Or EffectiveRights.CreateHierarchy Or EffectiveRights.Delete Or EffectiveRights.Modify Or EffectiveRights.Read
+                    If (gcfolder.EffectiveRights And ownerRights) <> ownerRights Then
                         Feedback.Text = "The GCADMIN account does not have OWNER permissions on this folder. Please correct this first"
                         Feedback.Refresh()
                         Threading.Thread.Sleep(3000)

@@ -72,8 +72,9 @@ Partial Public Class Form1
 
     Private Sub CheckBox3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox3.CheckedChanged
         If CheckBox3.Checked = True Then
-            ' Unchecking writes nothing, so an earlier "True" stays in the file.
             INIWrapper.WriteINIValue(inifile, "CategoryList", "DeleteOthers", "True")
+        Else
+            INIWrapper.WriteINIValue(inifile, "CategoryList", "DeleteOthers", "False")
         End If
     End Sub
 
@@ -134,6 +135,7 @@ Partial Public Class Form1
         service.Credentials = New WebCredentials(strEmail, strPwd)
         ServicePointManager.ServerCertificateValidationCallback = AddressOf ValidateCertificate
 
+        Feedback.Visible = True
         If impersonateUser(service, strEmail) = False Then
             Throw New Exception("GCADMIN service account logon error")
         End If
@@ -150,9 +152,9 @@ Partial Public Class Form1
                 bExists = False
             ElseIf thisfolder.FolderClass = "IPF.Appointment" Then
 
-                ' The rights value must equal 63 exactly; a folder with any other combination of
-                ' rights is reported as lacking owner permissions.
-                If thisfolder.EffectiveRights = 63 Then
+                ' The rights must include all of 63; a folder lacking any of them is reported as
+                ' lacking owner permissions.
+                If (thisfolder.EffectiveRights And 63) = 63 Then
                     Feedback.Visible = False
                     bExists = True
                 Else

@@ -31,9 +31,14 @@ Public Class ExchangeTests
         End Using
     End Sub
 
+    ''' <summary>Gives gcadmin owner rights on /Office_1/Staff plus ViewPrivateItems (64).</summary>
+    Private Shared Sub OwnerWithPrivateItems(store As String)
+        File.WriteAllLines(Path.Combine(store, "public", "Office_1", "Staff", "folder.ini"), {"Class=IPF.Appointment", "[Rights]", "gcadmin@example.com=127"})
+    End Sub
+
     <Fact>
     Public Sub AddCalendarAcceptsAnOwnedCalendarThroughTheManualUrl()
-        NewStore()
+        OwnerWithPrivateItems(NewStore())
         Dim config As String = AdminConfig("Calendar#Admin1", "[Indexes]", "GCindex=1", "[GroupCalendars]", "1=/Office_1/Other")
         Using form As Form1 = OpenForm1(config)
             form.TextBox15.Text = Url
@@ -81,7 +86,8 @@ Public Class ExchangeTests
     <Fact>
     Public Sub TestAppointmentLandsInTheSelectedCalendar()
         Dim store As String = NewStore()
-        Dim config As String = AdminConfig("Calendar#Admin1", "[Indexes]", "GCindex=1", "[GroupCalendars]", "1=/Office_1/Staff")
+        OwnerWithPrivateItems(store)
+        Dim config As String = AdminConfig("Calendar#Admin1", "[Indexes]", "GCindex=2", "[GroupCalendars]", "1=/Office_1/Staff", "2=/Office_1/Nowhere")
         Using form As Form1 = OpenForm1(config), closer As New ModalCloser()
             form.TextBox15.Text = Url
             form.ListBox1.SelectedIndex = 0
@@ -89,6 +95,11 @@ Public Class ExchangeTests
             Assert.Equal({"The gcadmin account was able to create a test appointment in /Office_1/Staff"}, closer.Messages)
             Dim item As String = Directory.GetFiles(Path.Combine(store, "public", "Office_1", "Staff"), "*.item").Single()
             Assert.Contains("Subject=test", File.ReadAllLines(item))
+            Dim shown As New List(Of String)
+            AddHandler form.Feedback.TextChanged, Sub() If form.Feedback.Visible Then shown.Add(form.Feedback.Text)
+            form.ListBox1.SelectedIndex = 1
+            form.Button12.PerformClick()
+            Assert.Contains("the folder was not found in the exchange store", shown)
         End Using
     End Sub
 

@@ -267,6 +267,8 @@ Public Class Form1Tests
             Assert.Equal("Blue", form.TextBox17.Text)
             Assert.True(form.CheckBox3.Checked)
             Assert.Equal("Besprechung", form.TextBox18.Text)
+            form.CheckBox3.Checked = False
+            Assert.Equal("False", Ini(config, "CategoryList", "DeleteOthers"))
         End Using
     End Sub
 
@@ -317,7 +319,9 @@ Public Class Form1Tests
         Using form As Form1 = OpenForm1(NewConfig())
             Dim validate As MethodInfo = GetType(Form1).GetMethod("ValidateCertificate", BindingFlags.NonPublic Or BindingFlags.Instance)
             Dim args As Object() = {Nothing, Nothing, Nothing, SslPolicyErrors.RemoteCertificateNameMismatch}
+            Dim chainErrors As Object() = {Nothing, Nothing, Nothing, SslPolicyErrors.RemoteCertificateChainErrors}
             Assert.False(CBool(validate.Invoke(form, args)))
+            Assert.False(CBool(validate.Invoke(form, chainErrors)))
             form.CheckBox2.Checked = True
             Assert.True(CBool(validate.Invoke(form, args)))
         End Using
