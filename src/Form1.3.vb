@@ -252,6 +252,7 @@ Partial Public Class Form1
                 Exit Sub
             Else
                 blimitmessage = False
+                Exit Sub
             End If
         End If
         WriteINIValue(inifile, strCalendarName, "HideWhenSubjectContains", strCalendarText)
@@ -275,6 +276,7 @@ Partial Public Class Form1
                 Exit Sub
             Else
                 blimitmessage = False
+                Exit Sub
             End If
         End If
         WriteINIValue(inifile, strCalendarName, "HideWhenBodyContains", strCalendarText)
@@ -298,6 +300,7 @@ Partial Public Class Form1
                 Exit Sub
             Else
                 blimitmessage = False
+                Exit Sub
             End If
         End If
         WriteINIValue(inifile, strCalendarName, "ShowWhenSubjectContains", strCalendarText)
@@ -321,6 +324,7 @@ Partial Public Class Form1
                 Exit Sub
             Else
                 blimitmessage = False
+                Exit Sub
             End If
         End If
         WriteINIValue(inifile, strCalendarName, "ShowWhenBodyContains", strCalendarText)
@@ -343,6 +347,7 @@ Partial Public Class Form1
                 Exit Sub
             Else
                 blimitmessage = False
+                Exit Sub
             End If
         End If
         WriteINIValue(inifile, strCalendarName, "ShowWhenCatContains", strCalendarText)
@@ -365,6 +370,7 @@ Partial Public Class Form1
                 Exit Sub
             Else
                 blimitmessage = False
+                Exit Sub
             End If
         End If
         WriteINIValue(inifile, strCalendarName, "HideWhenCatContains", strCalendarText)
@@ -474,9 +480,13 @@ Partial Public Class Form1
                 Dim serviceBindingInformation As DirectoryEntry = results.GetDirectoryEntry
                 scpUrl = serviceBindingInformation.Properties("serviceBindingInformation").Value.ToString()
                 MsgBox("The Autodiscover URL from the SCP in the AD is : " & Chr(10) & scpUrl)
+                serviceBindingInformation.Dispose()
             Else
                 MsgBox("No SCP found in the AD!!")
             End If
+            adSearcher.Dispose()
+            adAutodiscoverScp.Dispose()
+            adRootDSE.Dispose()
         Catch ex As Exception
             MsgBox("The following error occured." & ex.ToString())
         End Try

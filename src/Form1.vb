@@ -63,7 +63,9 @@ Partial Public Class Form1
 
                 ' Bind the List
                 e.DrawBackground()
-                e.Graphics.DrawString(ListBox1.Items(e.Index).ToString, e.Font, New SolidBrush(clrSelectedText), e.Bounds)
+                Using selectedBrush As New SolidBrush(clrSelectedText)
+                    e.Graphics.DrawString(ListBox1.Items(e.Index).ToString, e.Font, selectedBrush, e.Bounds)
+                End Using
 
             Else
 
