@@ -88,7 +88,7 @@ Partial Public NotInheritable Class SettingsForm
             Return True
         End If
 
-        ' Allow self-signed certificates. This is needed to see the error message returned by the mail store
+        ' Any chain error, self-signed certificates included, is refused: this callback is set process-wide.
 
         If (policyErrors And SslPolicyErrors.RemoteCertificateChainErrors) <> 0 Then
             Dim status As X509ChainStatus
@@ -106,7 +106,7 @@ Partial Public NotInheritable Class SettingsForm
                 End If
             End If
 
-            Return True
+            Return False
         End If
 
         Return False

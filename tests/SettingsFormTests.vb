@@ -376,6 +376,9 @@ Public Class SettingsFormTests
             Dim service As New Ews.ExchangeService() With {.Url = New Uri(Url), .Credentials = New Ews.WebCredentials("gcadmin@example.com", "Calendar#Admin1")}
             form.ListContactGroups(service)                        ' its item class is hidden: no group is found
             Assert.Equal({"-733526324"}, closer.Messages)
+            ' The certificate check is process-wide: a chain error, self-signed included, is refused.
+            Dim validate As MethodInfo = GetType(SettingsForm).GetMethod("ValidateServerCertificate", BindingFlags.NonPublic Or BindingFlags.Instance)
+            Assert.False(CBool(validate.Invoke(form, {Nothing, Nothing, Nothing, Net.Security.SslPolicyErrors.RemoteCertificateChainErrors})))
         End Using
     End Sub
 
