@@ -177,7 +177,7 @@ Partial Public NotInheritable Class SettingsForm
         Next
 
         ' Entry numbers start at 1, so only a found entry is written.
-        If CDbl(anzx) > 0 Then
+        If Val(anzx) > 0 Then
             IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733519935), anzx, Me.GetOptionsTextBox().Text)
         End If
 

@@ -199,6 +199,9 @@ Public Class SettingsFormTests
             Assert.Equal("desk 4", form.OptionsTextBox.Text)
             form.OptionsTextBox.Text = "desk 5"
             Assert.Equal("desk 5", Ini(config, "-733519935", "1"))
+            INIWrapper.WriteINIValue(config, Users, "1", "Alice@example.com")   ' edited by hand: the case differs
+            form.OptionsTextBox.Text = "desk 6"                                ' matches no stored name: not written
+            Assert.Equal("desk 5", Ini(config, "-733519935", "1"))
         End Using
     End Sub
 
