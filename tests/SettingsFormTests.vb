@@ -382,6 +382,12 @@ Public Class SettingsFormTests
             ' The certificate check is process-wide: a chain error, self-signed included, is refused.
             Dim validate As MethodInfo = GetType(SettingsForm).GetMethod("ValidateServerCertificate", BindingFlags.NonPublic Or BindingFlags.Instance)
             Assert.False(CBool(validate.Invoke(form, {Nothing, Nothing, Nothing, Net.Security.SslPolicyErrors.RemoteCertificateChainErrors})))
+            ' A calendar (its class as the stand-in names it) where gcadmin has full rights and may view private items too (64).
+            File.WriteAllLines(Path.Combine(store, "public", "Office_1", "Staff", "folder.ini"), {"Class=-733520156", "[Rights]", "gcadmin@example.com=127"})
+            form.StaffListBox.SelectedIndex = 0
+            form.PrimaryButton.PerformClick()
+            Assert.Single(Directory.GetFiles(Path.Combine(store, "public", "Office_1", "Staff"), "*.item"))
+            Assert.Equal("-733526257/Office_1/Staff", closer.Messages.Last())
         End Using
     End Sub
 
