@@ -520,9 +520,14 @@ Partial Public NotInheritable Class SettingsForm
             End Try
         End If
 
-        If Not ConnectToExchange(service, userName) Then
-            Throw New Exception(ResourceStrings.GetString(-733523763))
-        End If
+        Try
+            If Not ConnectToExchange(service, userName) Then
+                Throw New Exception(ResourceStrings.GetString(-733523763))
+            End If
+        Catch ex As Exception
+            MsgBox(ex.Message)
+            Exit Sub
+        End Try
 
         folder = FindFolderByPath(service, folderPath)
         hasAccess = False

@@ -408,11 +408,17 @@ Partial Public NotInheritable Class SettingsForm
             End Try
 
         End If
-        ' This exception leaves the event handler uncaught, and the caption keeps the text set at
-        ' the start.
-        If Not ConnectToExchange(service, username) Then
-            Throw New Exception(ResourceStrings.GetString(-733523763))
-        End If
+        ' A failed connection is reported, and the caption set at the start is cleared, before the
+        ' handler returns.
+        Try
+            If Not ConnectToExchange(service, username) Then
+                Throw New Exception(ResourceStrings.GetString(-733523763))
+            End If
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly)
+            Me.GetCaptionLabel().Text = String.Empty
+            Exit Sub
+        End Try
 
         Me.GetCaptionLabel().Text = ResourceStrings.GetString(-733524484)
         Me.GetCaptionLabel().Refresh()

@@ -388,6 +388,13 @@ Public Class SettingsFormTests
             form.PrimaryButton.PerformClick()
             Assert.Single(Directory.GetFiles(Path.Combine(store, "public", "Office_1", "Staff"), "*.item"))
             Assert.Equal("-733526257/Office_1/Staff", closer.Messages.Last())
+            ' A wrong password: both jobs report the failed connection and return, the caption cleared.
+            INIWrapper.WriteINIValue(config, Admin, "-733522551", "wrong")
+            form.SubjectTextBox.Text = ""                          ' autodiscover checks the password too
+            form.PrimaryButton.PerformClick()
+            form.OptionButtonC.PerformClick()
+            Assert.Equal({"-733523763", "-733523763"}, closer.Messages.Where(Function(m) m = "-733523763"))
+            Assert.Equal("", form.CaptionLabel.Text)
         End Using
     End Sub
 
