@@ -59,6 +59,8 @@ Partial Public NotInheritable Class SettingsForm
                     Threading.Thread.Sleep(2000)
                 Catch ex As Exception
                     MsgBox(ex.Message.ToString)
+                    ConnectToExchange = False
+                    Exit Function
                 End Try
             Else
 
@@ -71,6 +73,8 @@ Partial Public NotInheritable Class SettingsForm
 
                 Catch ex As Exception
                     MsgBox("Autodiscovery test mailbox - FAILED" & ex.Message.ToString)
+                    ConnectToExchange = False
+                    Exit Function
                 End Try
 
 
