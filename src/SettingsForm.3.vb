@@ -111,6 +111,7 @@ Partial Public NotInheritable Class SettingsForm
                     Exit Sub
                 End If
                 _isDirty = False
+                Exit Sub
             End If
 
             'Save the string to the INI file
@@ -139,6 +140,7 @@ Partial Public NotInheritable Class SettingsForm
                     Exit Sub
                 End If
                 _isDirty = False
+                Exit Sub
             End If
 
             'Save the string to the INI file
@@ -167,6 +169,7 @@ Partial Public NotInheritable Class SettingsForm
                     Exit Sub
                 End If
                 _isDirty = False
+                Exit Sub
             End If
 
             'Save the string to the INI file
@@ -195,6 +198,7 @@ Partial Public NotInheritable Class SettingsForm
                     Exit Sub
                 End If
                 _isDirty = False
+                Exit Sub
             End If
 
             'Save the string to the INI file
@@ -223,6 +227,7 @@ Partial Public NotInheritable Class SettingsForm
                     Exit Sub
                 End If
                 _isDirty = False
+                Exit Sub
             End If
 
             'Save the string to the INI file
@@ -251,6 +256,7 @@ Partial Public NotInheritable Class SettingsForm
                     Exit Sub
                 End If
                 _isDirty = False
+                Exit Sub
             End If
 
             'Save the string to the INI file

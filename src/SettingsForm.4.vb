@@ -533,13 +533,14 @@ Partial Public NotInheritable Class SettingsForm
             If Len(Tname) < 3 Then
                 GetSearchTextBox().Text = String.Empty
                 ' With a short name the warnings alternate. The first change warns and returns,
-                ' and the next clears the flag and goes on to the write.
+                ' and the next clears the flag and returns too, so nothing is written.
                 If Not _isDirty Then
                     MsgBox(ResourceStrings.GetString(-733521087), MsgBoxStyle.OkOnly)
                     _isDirty = True
                     Exit Sub
                 End If
                 _isDirty = False
+                Exit Sub
             End If
             IniFile.IniValue(_iniPath, Tname, ResourceStrings.GetString(-733521169), GetExtraTextBox().Text)
         End If

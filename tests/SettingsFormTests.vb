@@ -245,7 +245,7 @@ Public Class SettingsFormTests
             form.InstanceNoteTextBox.Text = "x"
             Assert.Equal({ShortName}, closer.Messages)
             Assert.Equal("", form.InstanceNoteTextBox.Text)
-            Assert.Equal("x", Ini(config, "", "-733521387"))      ' the clearing's own change was the warned one
+            Assert.Null(Ini(config, "", "-733521387"))            ' nothing is saved under the empty name
             form.NinthCheckBox.Checked = True
             Assert.Equal({ShortName, ShortName}, closer.Messages)
             closer.Messages.Clear()
