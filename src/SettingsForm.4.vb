@@ -348,6 +348,7 @@ Partial Public NotInheritable Class SettingsForm
             csvWriter.Close()
             MsgBox(ResourceStrings.GetString(-733524631), MsgBoxStyle.OkOnly)
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly)
         End Try
     End Sub
 
@@ -517,6 +518,7 @@ Partial Public NotInheritable Class SettingsForm
             writer.Close()
             Process.Start(configFolder & ResourceStrings.GetString(-733524402) & Tname & ResourceStrings.GetString(-733524410))
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly)
         End Try
 
     End Sub
