@@ -123,7 +123,7 @@ Partial Public NotInheritable Class SettingsForm
 
             ' Stops adding the remaining selections when either the process or the group number
             ' was not found.
-            If Not (CType(processIndex, Double) > 0 And CType(groupIndex, Double) > 0) Then Exit For
+            If Not (Val(processIndex) > 0 And Val(groupIndex) > 0) Then Exit For
 
             '***Add a group selected to the group in the process.
             memberCount = CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522151) & processIndex), Integer)

@@ -233,6 +233,9 @@ Public Class SettingsFormTests
             Assert.Null(Ini(config, Share & "1", "1"))
             Assert.Equal({"alice@example.com", "carol@example.com"}, Texts(form.TemplatesListBox.Items))
             Assert.Equal({"carol@example.com"}, Texts(form.TemplatesListBox.CheckedItems))
+            INIWrapper.WriteINIValue(config, Users, "2", "Bob@example.com")     ' edited by hand: the case differs
+            form.ForwardNoteButton.PerformClick()                                ' bob matches no stored name: nothing added
+            Assert.Equal("2", Ini(config, Idx, MemberCount & "1"))
         End Using
     End Sub
 
