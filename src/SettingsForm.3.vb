@@ -541,7 +541,8 @@ Partial Public NotInheritable Class SettingsForm
             If Len(folder.DisplayName) = 0 Then
                 hasAccess = False
             ElseIf folder.FolderClass = ResourceStrings.GetString(-733520156) Then
-                If (folder.EffectiveRights And (EffectiveRights.CreateAssociated Or EffectiveRights.CreateContents Or EffectiveRights.CreateHierarchy Or EffectiveRights.Delete Or EffectiveRights.Modify Or EffectiveRights.Read)) <> (EffectiveRights.CreateAssociated Or EffectiveRights.CreateContents Or EffectiveRights.CreateHierarchy Or EffectiveRights.Delete Or EffectiveRights.Modify Or EffectiveRights.Read) Then
+                Dim fullRights As EffectiveRights = EffectiveRights.CreateAssociated Or EffectiveRights.CreateContents Or EffectiveRights.CreateHierarchy Or EffectiveRights.Delete Or EffectiveRights.Modify Or EffectiveRights.Read
+                If (folder.EffectiveRights And fullRights) <> fullRights Then
                     GetStatusLabel().Text = ResourceStrings.GetString(-733520178)
                     GetStatusLabel().Refresh()
                     Thread.Sleep(3000)
