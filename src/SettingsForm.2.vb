@@ -59,6 +59,8 @@ Partial Public NotInheritable Class SettingsForm
                     Threading.Thread.Sleep(2000)
                 Catch ex As Exception
                     MsgBox(ex.Message.ToString)
+                    ConnectToExchange = False
+                    Exit Function
                 End Try
             Else
 
@@ -71,6 +73,8 @@ Partial Public NotInheritable Class SettingsForm
 
                 Catch ex As Exception
                     MsgBox("Autodiscovery test mailbox - FAILED" & ex.Message.ToString)
+                    ConnectToExchange = False
+                    Exit Function
                 End Try
 
 
@@ -88,7 +92,7 @@ Partial Public NotInheritable Class SettingsForm
             Return True
         End If
 
-        ' Allow self-signed certificates. This is needed to see the error message returned by the mail store
+        ' Any chain error, self-signed certificates included, is refused: this callback is set process-wide.
 
         If (policyErrors And SslPolicyErrors.RemoteCertificateChainErrors) <> 0 Then
             Dim status As X509ChainStatus
@@ -106,7 +110,7 @@ Partial Public NotInheritable Class SettingsForm
                 End If
             End If
 
-            Return True
+            Return False
         End If
 
         Return False

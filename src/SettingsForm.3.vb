@@ -111,6 +111,7 @@ Partial Public NotInheritable Class SettingsForm
                     Exit Sub
                 End If
                 _isDirty = False
+                Exit Sub
             End If
 
             'Save the string to the INI file
@@ -139,6 +140,7 @@ Partial Public NotInheritable Class SettingsForm
                     Exit Sub
                 End If
                 _isDirty = False
+                Exit Sub
             End If
 
             'Save the string to the INI file
@@ -167,6 +169,7 @@ Partial Public NotInheritable Class SettingsForm
                     Exit Sub
                 End If
                 _isDirty = False
+                Exit Sub
             End If
 
             'Save the string to the INI file
@@ -195,6 +198,7 @@ Partial Public NotInheritable Class SettingsForm
                     Exit Sub
                 End If
                 _isDirty = False
+                Exit Sub
             End If
 
             'Save the string to the INI file
@@ -223,6 +227,7 @@ Partial Public NotInheritable Class SettingsForm
                     Exit Sub
                 End If
                 _isDirty = False
+                Exit Sub
             End If
 
             'Save the string to the INI file
@@ -251,6 +256,7 @@ Partial Public NotInheritable Class SettingsForm
                     Exit Sub
                 End If
                 _isDirty = False
+                Exit Sub
             End If
 
             'Save the string to the INI file
@@ -520,9 +526,14 @@ Partial Public NotInheritable Class SettingsForm
             End Try
         End If
 
-        If Not ConnectToExchange(service, userName) Then
-            Throw New Exception(ResourceStrings.GetString(-733523763))
-        End If
+        Try
+            If Not ConnectToExchange(service, userName) Then
+                Throw New Exception(ResourceStrings.GetString(-733523763))
+            End If
+        Catch ex As Exception
+            MsgBox(ex.Message)
+            Exit Sub
+        End Try
 
         folder = FindFolderByPath(service, folderPath)
         hasAccess = False
@@ -530,7 +541,8 @@ Partial Public NotInheritable Class SettingsForm
             If Len(folder.DisplayName) = 0 Then
                 hasAccess = False
             ElseIf folder.FolderClass = ResourceStrings.GetString(-733520156) Then
-                If folder.EffectiveRights <> (EffectiveRights.CreateAssociated Or EffectiveRights.CreateContents Or EffectiveRights.CreateHierarchy Or EffectiveRights.Delete Or EffectiveRights.Modify Or EffectiveRights.Read) Then
+                Dim fullRights As EffectiveRights = EffectiveRights.CreateAssociated Or EffectiveRights.CreateContents Or EffectiveRights.CreateHierarchy Or EffectiveRights.Delete Or EffectiveRights.Modify Or EffectiveRights.Read
+                If (folder.EffectiveRights And fullRights) <> fullRights Then
                     GetStatusLabel().Text = ResourceStrings.GetString(-733520178)
                     GetStatusLabel().Refresh()
                     Thread.Sleep(3000)

@@ -177,7 +177,7 @@ Partial Public NotInheritable Class SettingsForm
         Next
 
         ' Entry numbers start at 1, so only a found entry is written.
-        If CDbl(anzx) > 0 Then
+        If Val(anzx) > 0 Then
             IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733519935), anzx, Me.GetOptionsTextBox().Text)
         End If
 
@@ -348,6 +348,7 @@ Partial Public NotInheritable Class SettingsForm
             csvWriter.Close()
             MsgBox(ResourceStrings.GetString(-733524631), MsgBoxStyle.OkOnly)
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly)
         End Try
     End Sub
 
@@ -408,11 +409,17 @@ Partial Public NotInheritable Class SettingsForm
             End Try
 
         End If
-        ' This exception leaves the event handler uncaught, and the caption keeps the text set at
-        ' the start.
-        If Not ConnectToExchange(service, username) Then
-            Throw New Exception(ResourceStrings.GetString(-733523763))
-        End If
+        ' A failed connection is reported, and the caption set at the start is cleared, before the
+        ' handler returns.
+        Try
+            If Not ConnectToExchange(service, username) Then
+                Throw New Exception(ResourceStrings.GetString(-733523763))
+            End If
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly)
+            Me.GetCaptionLabel().Text = String.Empty
+            Exit Sub
+        End Try
 
         Me.GetCaptionLabel().Text = ResourceStrings.GetString(-733524484)
         Me.GetCaptionLabel().Refresh()
@@ -511,6 +518,7 @@ Partial Public NotInheritable Class SettingsForm
             writer.Close()
             Process.Start(configFolder & ResourceStrings.GetString(-733524402) & Tname & ResourceStrings.GetString(-733524410))
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly)
         End Try
 
     End Sub
@@ -527,13 +535,14 @@ Partial Public NotInheritable Class SettingsForm
             If Len(Tname) < 3 Then
                 GetSearchTextBox().Text = String.Empty
                 ' With a short name the warnings alternate. The first change warns and returns,
-                ' and the next clears the flag and goes on to the write.
+                ' and the next clears the flag and returns too, so nothing is written.
                 If Not _isDirty Then
                     MsgBox(ResourceStrings.GetString(-733521087), MsgBoxStyle.OkOnly)
                     _isDirty = True
                     Exit Sub
                 End If
                 _isDirty = False
+                Exit Sub
             End If
             IniFile.IniValue(_iniPath, Tname, ResourceStrings.GetString(-733521169), GetExtraTextBox().Text)
         End If

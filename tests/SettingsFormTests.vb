@@ -199,6 +199,9 @@ Public Class SettingsFormTests
             Assert.Equal("desk 4", form.OptionsTextBox.Text)
             form.OptionsTextBox.Text = "desk 5"
             Assert.Equal("desk 5", Ini(config, "-733519935", "1"))
+            INIWrapper.WriteINIValue(config, Users, "1", "Alice@example.com")   ' edited by hand: the case differs
+            form.OptionsTextBox.Text = "desk 6"                                ' matches no stored name: not written
+            Assert.Equal("desk 5", Ini(config, "-733519935", "1"))
         End Using
     End Sub
 
@@ -230,6 +233,9 @@ Public Class SettingsFormTests
             Assert.Null(Ini(config, Share & "1", "1"))
             Assert.Equal({"alice@example.com", "carol@example.com"}, Texts(form.TemplatesListBox.Items))
             Assert.Equal({"carol@example.com"}, Texts(form.TemplatesListBox.CheckedItems))
+            INIWrapper.WriteINIValue(config, Users, "2", "Bob@example.com")     ' edited by hand: the case differs
+            form.ForwardNoteButton.PerformClick()                                ' bob matches no stored name: nothing added
+            Assert.Equal("2", Ini(config, Idx, MemberCount & "1"))
         End Using
     End Sub
 
@@ -242,7 +248,7 @@ Public Class SettingsFormTests
             form.InstanceNoteTextBox.Text = "x"
             Assert.Equal({ShortName}, closer.Messages)
             Assert.Equal("", form.InstanceNoteTextBox.Text)
-            Assert.Equal("x", Ini(config, "", "-733521387"))      ' the clearing's own change was the warned one
+            Assert.Null(Ini(config, "", "-733521387"))            ' nothing is saved under the empty name
             form.NinthCheckBox.Checked = True
             Assert.Equal({ShortName, ShortName}, closer.Messages)
             closer.Messages.Clear()
@@ -376,6 +382,22 @@ Public Class SettingsFormTests
             Dim service As New Ews.ExchangeService() With {.Url = New Uri(Url), .Credentials = New Ews.WebCredentials("gcadmin@example.com", "Calendar#Admin1")}
             form.ListContactGroups(service)                        ' its item class is hidden: no group is found
             Assert.Equal({"-733526324"}, closer.Messages)
+            ' The certificate check is process-wide: a chain error, self-signed included, is refused.
+            Dim validate As MethodInfo = GetType(SettingsForm).GetMethod("ValidateServerCertificate", BindingFlags.NonPublic Or BindingFlags.Instance)
+            Assert.False(CBool(validate.Invoke(form, {Nothing, Nothing, Nothing, Net.Security.SslPolicyErrors.RemoteCertificateChainErrors})))
+            ' A calendar (its class as the stand-in names it) where gcadmin has full rights and may view private items too (64).
+            File.WriteAllLines(Path.Combine(store, "public", "Office_1", "Staff", "folder.ini"), {"Class=-733520156", "[Rights]", "gcadmin@example.com=127"})
+            form.StaffListBox.SelectedIndex = 0
+            form.PrimaryButton.PerformClick()
+            Assert.Single(Directory.GetFiles(Path.Combine(store, "public", "Office_1", "Staff"), "*.item"))
+            Assert.Equal("-733526257/Office_1/Staff", closer.Messages.Last())
+            ' A wrong password: both jobs report the failed connection and return, the caption cleared.
+            INIWrapper.WriteINIValue(config, Admin, "-733522551", "wrong")
+            form.SubjectTextBox.Text = ""                          ' autodiscover checks the password too
+            form.PrimaryButton.PerformClick()
+            form.OptionButtonC.PerformClick()
+            Assert.Equal({"-733523763", "-733523763"}, closer.Messages.Where(Function(m) m = "-733523763"))
+            Assert.Equal("", form.CaptionLabel.Text)
         End Using
     End Sub
 
