@@ -1,6 +1,5 @@
 ' SettingsForm's control declarations, the accessor and alias names its code uses, the constructor,
-' the one place that wires every handler (see ../shared/SETTINGSFORM.md §1, §2 and §4), the Load
-' handler and the owner-drawn calendar list.
+' the one place that wires every handler, the Load handler and the owner-drawn calendar list.
 Partial Public NotInheritable Class SettingsForm
     Inherits System.Windows.Forms.Form
 

@@ -1,7 +1,5 @@
-' SettingsForm's methods that were lost with the block the first commit is missing, ported from
-' their Form1 twins (fillGClist, fillUSRlist, fillmemberlist, loadForm + the tail of Form1_Load,
-' InformEGCtoLoadUserlist, Button1/3/4_Click, ListBox1/2 SelectedIndexChanged and LostFocus,
-' TextBox2/3_Leave) and written with the ResourceStrings ids the form uses for the same data.
+' SettingsForm's loading of the config, its calendar, user and member lists, adding and removing
+' calendars and users, the reload signal and the GCADMIN credentials.
 Partial Public NotInheritable Class SettingsForm
     Inherits System.Windows.Forms.Form
 
