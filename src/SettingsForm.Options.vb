@@ -122,23 +122,23 @@ Partial Public NotInheritable Class SettingsForm
 
     Private Sub ShowSetupHelp(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' The help form is shared, so its text must be set before each modal show.
-        DialogHost.Forms.GetHelpForm().GetMessageTextBox().Text = ResourceStrings.GetString(-733526081)
-        DialogHost.Forms.GetHelpForm().ShowDialog()
+        My.Forms.HelpForm.MessageTextBox.Text = ResourceStrings.GetString(-733526081)
+        My.Forms.HelpForm.ShowDialog()
     End Sub
 
     Private Sub ShowLicenseInfo(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        DialogHost.Forms.GetHelpForm().GetMessageTextBox().Text = ResourceStrings.GetString(-733527929)
-        DialogHost.Forms.GetHelpForm().ShowDialog()
+        My.Forms.HelpForm.MessageTextBox.Text = ResourceStrings.GetString(-733527929)
+        My.Forms.HelpForm.ShowDialog()
     End Sub
 
     Private Sub ShowOptionsHelp(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        DialogHost.Forms.GetHelpForm().GetMessageTextBox().Text = ResourceStrings.GetString(-733527629)
-        DialogHost.Forms.GetHelpForm().ShowDialog()
+        My.Forms.HelpForm.MessageTextBox.Text = ResourceStrings.GetString(-733527629)
+        My.Forms.HelpForm.ShowDialog()
     End Sub
 
     Private Sub ShowAboutBox(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        DialogHost.Forms.GetHelpForm().GetMessageTextBox().Text = ResourceStrings.GetString(-733527201)
-        DialogHost.Forms.GetHelpForm().ShowDialog()
+        My.Forms.HelpForm.MessageTextBox.Text = ResourceStrings.GetString(-733527201)
+        My.Forms.HelpForm.ShowDialog()
     End Sub
 
 #Region "Settings"
@@ -524,8 +524,8 @@ Partial Public NotInheritable Class SettingsForm
     End Sub
 
     Private Sub ShowReadme(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        DialogHost.Forms.GetHelpForm().GetMessageTextBox().Text = ResourceStrings.GetString(-733525644)
-        DialogHost.Forms.GetHelpForm().ShowDialog()
+        My.Forms.HelpForm.MessageTextBox.Text = ResourceStrings.GetString(-733525644)
+        My.Forms.HelpForm.ShowDialog()
     End Sub
 
     Private Sub SaveSearchText(ByVal sender As System.Object, ByVal e As System.EventArgs)

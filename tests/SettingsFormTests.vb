@@ -433,7 +433,7 @@ Public Class SettingsFormTests
         Using form As SettingsForm = Open(NewConfig()), closer As New ModalCloser()
             Dim shown As New List(Of String)
             closer.OnDialog = Function(open As Form)
-                                  If TypeOf open Is HelpForm Then shown.Add(CType(open, HelpForm).GetMessageTextBox().Text)
+                                  If TypeOf open Is HelpForm Then shown.Add(CType(open, HelpForm).MessageTextBox.Text)
                                   Return False
                               End Function
             For Each help As Button In {form.SixthButton, form.SeventhButton, form.EighthButton, form.OptionsButton, form.ExtraActionButton}
