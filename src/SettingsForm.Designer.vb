@@ -334,7 +334,7 @@ Partial Class SettingsForm
         '
         'ExtraButton
         '
-        Me.ExtraButton.Image = ImageResources.icon_new
+        Me.ExtraButton.Image = Global.WindowsApplication1.My.Resources.Resources.icon_new
         Me.ExtraButton.ImageAlign = System.Drawing.ContentAlignment.BottomRight
         Me.ExtraButton.Location = New System.Drawing.Point(270, 325)
         Me.ExtraButton.Name = "ckBxBasNav"
@@ -846,7 +846,7 @@ Partial Class SettingsForm
         '
         'SearchPhoneButton
         '
-        Me.SearchPhoneButton.Image = ImageResources.HeaderPics3
+        Me.SearchPhoneButton.Image = Global.WindowsApplication1.My.Resources.Resources.HeaderPics3
         Me.SearchPhoneButton.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
         Me.SearchPhoneButton.Location = New System.Drawing.Point(649, 75)
         Me.SearchPhoneButton.Name = "btnSearchPhn"
@@ -858,7 +858,7 @@ Partial Class SettingsForm
         '
         'SaveNoteButton
         '
-        Me.SaveNoteButton.Image = ImageResources.save_32
+        Me.SaveNoteButton.Image = Global.WindowsApplication1.My.Resources.Resources.save_32
         Me.SaveNoteButton.ImageAlign = System.Drawing.ContentAlignment.TopCenter
         Me.SaveNoteButton.Location = New System.Drawing.Point(145, 377)
         Me.SaveNoteButton.Name = "btnSaveNote"
@@ -870,7 +870,7 @@ Partial Class SettingsForm
         '
         'ForwardNoteButton
         '
-        Me.ForwardNoteButton.Image = ImageResources.note_forward
+        Me.ForwardNoteButton.Image = Global.WindowsApplication1.My.Resources.Resources.note_forward
         Me.ForwardNoteButton.ImageAlign = System.Drawing.ContentAlignment.TopCenter
         Me.ForwardNoteButton.Location = New System.Drawing.Point(403, 169)
         Me.ForwardNoteButton.Name = "btnForwNOte"
@@ -882,7 +882,7 @@ Partial Class SettingsForm
         '
         'PhoneButton
         '
-        Me.PhoneButton.Image = ImageResources.HeaderPics3
+        Me.PhoneButton.Image = Global.WindowsApplication1.My.Resources.Resources.HeaderPics3
         Me.PhoneButton.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
         Me.PhoneButton.Location = New System.Drawing.Point(232, 75)
         Me.PhoneButton.Name = "btnPhone"
@@ -1019,7 +1019,7 @@ Partial Class SettingsForm
         '
         'RefreshNotesCopyButton
         '
-        Me.RefreshNotesCopyButton.Image = ImageResources.icon_minus
+        Me.RefreshNotesCopyButton.Image = Global.WindowsApplication1.My.Resources.Resources.icon_minus
         Me.RefreshNotesCopyButton.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
         Me.RefreshNotesCopyButton.Location = New System.Drawing.Point(383, 337)
         Me.RefreshNotesCopyButton.Name = "btnAddNot_Copy"
@@ -1031,7 +1031,7 @@ Partial Class SettingsForm
         '
         'RefreshNotesButton
         '
-        Me.RefreshNotesButton.Image = ImageResources.icon_minus
+        Me.RefreshNotesButton.Image = Global.WindowsApplication1.My.Resources.Resources.icon_minus
         Me.RefreshNotesButton.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
         Me.RefreshNotesButton.Location = New System.Drawing.Point(7, 337)
         Me.RefreshNotesButton.Name = "btnRefNot"
