@@ -46,7 +46,7 @@ Partial Public NotInheritable Class SettingsForm
     Friend WithEvents FolderRootTextBox As System.Windows.Forms.TextBox
     Friend WithEvents LetterheadTextBox As System.Windows.Forms.TextBox
     Friend WithEvents InstanceNoteTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents InstanceKeyTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents CalendarNameTextBox As System.Windows.Forms.TextBox
     Friend WithEvents MailingAddressLabel As System.Windows.Forms.Label
     Friend WithEvents AgentAddressLabel As System.Windows.Forms.Label
     Friend WithEvents GroupedAddressLabel As System.Windows.Forms.Label
@@ -63,41 +63,41 @@ Partial Public NotInheritable Class SettingsForm
     Friend WithEvents TicketGroupBox As System.Windows.Forms.GroupBox
     Friend WithEvents OptionButtonC As System.Windows.Forms.Button
     Friend WithEvents OptionButtonB As System.Windows.Forms.Button
-    Friend WithEvents NotesTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents lb_status As System.Windows.Forms.TextBox
     Friend WithEvents SecondaryLabel As System.Windows.Forms.Label
-    Friend WithEvents HelpLabel As System.Windows.Forms.Label
+    Friend WithEvents CountLabel As System.Windows.Forms.Label
     Friend WithEvents PrimaryButton As System.Windows.Forms.Button
     Friend WithEvents SubjectPanel As System.Windows.Forms.Panel
     Friend WithEvents StatusLabel As System.Windows.Forms.Label
     Friend WithEvents SubjectLabel As System.Windows.Forms.Label
-    Friend WithEvents SubjectTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents SaveLabel As System.Windows.Forms.Label
+    Friend WithEvents AutodiscoverUrlTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents IniPathLabel As System.Windows.Forms.Label
     Friend WithEvents PhoneNotesLabel As System.Windows.Forms.Label
     Friend WithEvents PendingNoteLabel As System.Windows.Forms.Label
     Friend WithEvents AccessibilityLabel As System.Windows.Forms.Label
     Friend WithEvents BasicTicketLabel As System.Windows.Forms.Label
-    Friend WithEvents TemplatesListBox As System.Windows.Forms.CheckedListBox
-    Friend WithEvents SearchPhoneButton As System.Windows.Forms.Button
+    Friend WithEvents MemberListBox As System.Windows.Forms.CheckedListBox
+    Friend WithEvents RemoveUserButton As System.Windows.Forms.Button
     Friend WithEvents SaveNoteButton As System.Windows.Forms.Button
     Friend WithEvents ForwardNoteButton As System.Windows.Forms.Button
-    Friend WithEvents PhoneButton As System.Windows.Forms.Button
+    Friend WithEvents RemoveCalendarButton As System.Windows.Forms.Button
     Friend WithEvents OpenCrmButton As System.Windows.Forms.Button
     Friend WithEvents TemplateLabel As System.Windows.Forms.Label
     Friend WithEvents EntitiesLabel As System.Windows.Forms.Label
     Friend WithEvents StaffLabel As System.Windows.Forms.Label
-    Friend WithEvents EntitiesListBox As System.Windows.Forms.ListBox
-    Friend WithEvents StaffListBox As System.Windows.Forms.ListBox
+    Friend WithEvents UserListBox As System.Windows.Forms.ListBox
+    Friend WithEvents CalendarListBox As System.Windows.Forms.ListBox
     Friend WithEvents EntityNameTextBox As System.Windows.Forms.TextBox
     Friend WithEvents EntityRootTextBox As System.Windows.Forms.TextBox
     Friend WithEvents EntityNameLabel As System.Windows.Forms.Label
     Friend WithEvents EntityIdLabel As System.Windows.Forms.Label
-    Friend WithEvents ProfileTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents RadminTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents NewUserTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents NewCalendarTextBox As System.Windows.Forms.TextBox
     Friend WithEvents RefreshNotesCopyButton As System.Windows.Forms.Button
     Friend WithEvents RefreshNotesButton As System.Windows.Forms.Button
     Friend WithEvents MainToolTip As System.Windows.Forms.ToolTip
-    Friend WithEvents FileDialog As System.Windows.Forms.OpenFileDialog
-    Friend WithEvents ClockTimer As System.Windows.Forms.Timer
+    Friend WithEvents IniOpenFileDialog As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents ImportStatusTimer As System.Windows.Forms.Timer
     Friend WithEvents RefreshTimer As System.Windows.Forms.Timer
     Friend WithEvents PrimaryLabel As System.Windows.Forms.Label
     Friend WithEvents PrimaryCheckBox As System.Windows.Forms.CheckBox
@@ -235,44 +235,8 @@ Partial Public NotInheritable Class SettingsForm
         Return LeaveTextBox
     End Function
 
-    Private Function GetCalendarListBox() As ListBox
-        Return StaffListBox
-    End Function
-
-    Private Function GetTargetListBox() As ListBox
-        Return StaffListBox
-    End Function
-
-    Private Function GetCountLabel() As Label
-        Return HelpLabel
-    End Function
-
-    Private Function GetFolderListBox() As ListBox
-        Return EntitiesListBox
-    End Function
-
-    Private Function GetPrimaryListBox() As ListBox
-        Return EntitiesListBox
-    End Function
-
     Private Function GetCaptionLabel() As Label
         Return CaptionLabel
-    End Function
-
-    Private Function GetStatusLabel() As TextBox
-        Return NotesTextBox
-    End Function
-
-    Private Function GetInfoTextBox() As TextBox
-        Return NotesTextBox
-    End Function
-
-    Private Function GetAccountComboBox() As TextBox
-        Return InstanceKeyTextBox
-    End Function
-
-    Private Function GetEntryTextBox() As TextBox
-        Return InstanceKeyTextBox
     End Function
 
     Private Function GetValue1TextBox() As TextBox
@@ -315,10 +279,6 @@ Partial Public NotInheritable Class SettingsForm
         Return OptionCheckBoxB
     End Function
 
-    Private Function GetFilterCheckBox() As CheckBox
-        Return OptionCheckBoxB
-    End Function
-
     Private Function GetOptionCheckBoxC() As CheckBox
         Return OptionCheckBoxC
     End Function
@@ -336,10 +296,6 @@ Partial Public NotInheritable Class SettingsForm
     End Function
 
     Private Function GetExtraTextBox() As TextBox
-        Return ExtraTextBox
-    End Function
-
-    Private Function GetSearchTextBox() As TextBox
         Return ExtraTextBox
     End Function
 
@@ -375,54 +331,7 @@ Partial Public NotInheritable Class SettingsForm
         Return LastCheckTextBox
     End Function
 
-    ''' <summary>The Start/Stop import button; ConnectAndSyncClick flips its text.</summary>
-    Private Function GetModeLabel() As Button
-        Return AutoRetrievalButton
-    End Function
-
-    ''' <summary>The import-status timer; only its Enabled is used.</summary>
-    Private Function GetConnectButton() As System.Windows.Forms.Timer
-        Return ClockTimer
-    End Function
-
-    Private ReadOnly Property ProcessListBox As ListBox
-        Get
-            Return StaffListBox
-        End Get
-    End Property
-
-    Private ReadOnly Property AvailableGroupsListBox As ListBox
-        Get
-            Return EntitiesListBox
-        End Get
-    End Property
-
-    Private ReadOnly Property AssignedGroupsListBox As CheckedListBox
-        Get
-            Return TemplatesListBox
-        End Get
-    End Property
-
-    ''' <summary>The remove-user button.</summary>
-    Private ReadOnly Property DetailsPanel As Button
-        Get
-            Return SearchPhoneButton
-        End Get
-    End Property
-
-    Private ReadOnly Property SearchTextBox As TextBox
-        Get
-            Return RadminTextBox
-        End Get
-    End Property
-
-    Private ReadOnly Property SelectedPathTextBox As TextBox
-        Get
-            Return InstanceKeyTextBox
-        End Get
-    End Property
-
-    Private ReadOnly Property SetFifthCheckBox As RadioButton
+    Private ReadOnly Property FirstModeOption As RadioButton
         Get
             Return InstanceRadioButton
         End Get
@@ -446,68 +355,6 @@ Partial Public NotInheritable Class SettingsForm
         End Get
     End Property
 
-    ''' <summary>The label that shows the INI path.</summary>
-    Private ReadOnly Property SetOptionButtonB As Label
-        Get
-            Return SaveLabel
-        End Get
-    End Property
-
-    Private ReadOnly Property IniOpenFileDialog As OpenFileDialog
-        Get
-            Return FileDialog
-        End Get
-    End Property
-
-    Private ReadOnly Property lb_status As TextBox
-        Get
-            Return NotesTextBox
-        End Get
-    End Property
-
-    Private ReadOnly Property txtAutodiscoverUrl As TextBox
-        Get
-            Return SubjectTextBox
-        End Get
-    End Property
-
-    Private ReadOnly Property toolTipMain As ToolTip
-        Get
-            Return MainToolTip
-        End Get
-    End Property
-
-    ' The five tooltip targets of ApplyTooltips.
-    Private ReadOnly Property btnContactsFolder As TextBox
-        Get
-            Return RadminTextBox
-        End Get
-    End Property
-
-    Private ReadOnly Property btnWhitelistFolder As TextBox
-        Get
-            Return EntityRootTextBox
-        End Get
-    End Property
-
-    Private ReadOnly Property cmbSpeaker As ListBox
-        Get
-            Return StaffListBox
-        End Get
-    End Property
-
-    Private ReadOnly Property chkEncryptRecipient As CheckedListBox
-        Get
-            Return TemplatesListBox
-        End Get
-    End Property
-
-    Private ReadOnly Property btnMergePst As Button
-        Get
-            Return OpenCrmButton
-        End Get
-    End Property
-
 #End Region
 
     Public Sub New()
@@ -524,20 +371,20 @@ Partial Public NotInheritable Class SettingsForm
         AddHandler Me.Load, AddressOf SettingsForm_Load
 
         ' Calendars, users and members.
-        AddHandler StaffListBox.DrawItem, AddressOf StaffListBox_DrawItem
-        AddHandler StaffListBox.SelectedIndexChanged, AddressOf ShowSelectedPath
-        AddHandler StaffListBox.SelectedIndexChanged, AddressOf OnCalendarSelectionChanged
-        AddHandler StaffListBox.LostFocus, AddressOf OnCalendarListLostFocus
-        AddHandler EntitiesListBox.SelectedIndexChanged, AddressOf OnUserSelectionChanged
-        AddHandler EntitiesListBox.LostFocus, AddressOf OnUserListLostFocus
-        AddHandler TemplatesListBox.ItemCheck, AddressOf OnItemCheck
+        AddHandler CalendarListBox.DrawItem, AddressOf StaffListBox_DrawItem
+        AddHandler CalendarListBox.SelectedIndexChanged, AddressOf ShowSelectedPath
+        AddHandler CalendarListBox.SelectedIndexChanged, AddressOf OnCalendarSelectionChanged
+        AddHandler CalendarListBox.LostFocus, AddressOf OnCalendarListLostFocus
+        AddHandler UserListBox.SelectedIndexChanged, AddressOf OnUserSelectionChanged
+        AddHandler UserListBox.LostFocus, AddressOf OnUserListLostFocus
+        AddHandler MemberListBox.ItemCheck, AddressOf OnItemCheck
         AddHandler RefreshNotesButton.Click, AddressOf AddPrimaryItem
-        AddHandler RadminTextBox.GotFocus, AddressOf ClearPlaceholderText
-        AddHandler RadminTextBox.KeyPress, AddressOf OnSearchKeyPress
-        AddHandler PhoneButton.Click, AddressOf RemovePrimaryItem
+        AddHandler NewCalendarTextBox.GotFocus, AddressOf ClearPlaceholderText
+        AddHandler NewCalendarTextBox.KeyPress, AddressOf OnSearchKeyPress
+        AddHandler RemoveCalendarButton.Click, AddressOf RemovePrimaryItem
         AddHandler RefreshNotesCopyButton.Click, AddressOf AddSecondaryItem
-        AddHandler ProfileTextBox.KeyPress, AddressOf OnListKeyPress
-        AddHandler SearchPhoneButton.Click, AddressOf HandleRemoveClick
+        AddHandler NewUserTextBox.KeyPress, AddressOf OnListKeyPress
+        AddHandler RemoveUserButton.Click, AddressOf HandleRemoveClick
         AddHandler ForwardNoteButton.Click, AddressOf ReorderSelected
         AddHandler SaveNoteButton.Click, AddressOf DeleteSelectedEntry
 
@@ -586,7 +433,7 @@ Partial Public NotInheritable Class SettingsForm
         AddHandler SixthCheckBox.CheckedChanged, AddressOf OnOptionTwoChecked
         AddHandler RetrievedCountTextBox.TextChanged, AddressOf SaveTextValue1Changed
         AddHandler LastCheckTextBox.TextChanged, AddressOf SaveTextValue2Changed
-        AddHandler ClockTimer.Tick, AddressOf RefreshStatusDisplay
+        AddHandler ImportStatusTimer.Tick, AddressOf RefreshStatusDisplay
         AddHandler RefreshTimer.Tick, AddressOf UpdateItemCount
 
         ' Exchange, directory, export and help.
@@ -613,10 +460,10 @@ Partial Public NotInheritable Class SettingsForm
         ' contain the selected user.
         If _checkedIndexes.Contains(e.Index) Then
             Using highlight As New SolidBrush(HighlightTextColor)
-                e.Graphics.DrawString(StaffListBox.Items(e.Index).ToString(), e.Font, highlight, e.Bounds)
+                e.Graphics.DrawString(CalendarListBox.Items(e.Index).ToString(), e.Font, highlight, e.Bounds)
             End Using
         Else
-            e.Graphics.DrawString(StaffListBox.Items(e.Index).ToString(), e.Font, Brushes.Black, e.Bounds)
+            e.Graphics.DrawString(CalendarListBox.Items(e.Index).ToString(), e.Font, Brushes.Black, e.Bounds)
         End If
     End Sub
 

@@ -46,7 +46,7 @@ Partial Class SettingsForm
         Me.FolderRootTextBox = New System.Windows.Forms.TextBox()
         Me.LetterheadTextBox = New System.Windows.Forms.TextBox()
         Me.InstanceNoteTextBox = New System.Windows.Forms.TextBox()
-        Me.InstanceKeyTextBox = New System.Windows.Forms.TextBox()
+        Me.CalendarNameTextBox = New System.Windows.Forms.TextBox()
         Me.MailingAddressLabel = New System.Windows.Forms.Label()
         Me.AgentAddressLabel = New System.Windows.Forms.Label()
         Me.GroupedAddressLabel = New System.Windows.Forms.Label()
@@ -64,43 +64,43 @@ Partial Class SettingsForm
         Me.CaptionLabel = New System.Windows.Forms.Label()
         Me.OptionButtonC = New System.Windows.Forms.Button()
         Me.OptionButtonB = New System.Windows.Forms.Button()
-        Me.NotesTextBox = New System.Windows.Forms.TextBox()
+        Me.lb_status = New System.Windows.Forms.TextBox()
         Me.SecondaryLabel = New System.Windows.Forms.Label()
-        Me.HelpLabel = New System.Windows.Forms.Label()
+        Me.CountLabel = New System.Windows.Forms.Label()
         Me.PrimaryButton = New System.Windows.Forms.Button()
         Me.SubjectPanel = New System.Windows.Forms.Panel()
         Me.StatusLabel = New System.Windows.Forms.Label()
         Me.SubjectLabel = New System.Windows.Forms.Label()
-        Me.SubjectTextBox = New System.Windows.Forms.TextBox()
-        Me.SaveLabel = New System.Windows.Forms.Label()
+        Me.AutodiscoverUrlTextBox = New System.Windows.Forms.TextBox()
+        Me.IniPathLabel = New System.Windows.Forms.Label()
         Me.PhoneNotesLabel = New System.Windows.Forms.Label()
         Me.PendingNoteLabel = New System.Windows.Forms.Label()
         Me.AccessibilityLabel = New System.Windows.Forms.Label()
         Me.BasicTicketLabel = New System.Windows.Forms.Label()
-        Me.TemplatesListBox = New System.Windows.Forms.CheckedListBox()
-        Me.SearchPhoneButton = New System.Windows.Forms.Button()
+        Me.MemberListBox = New System.Windows.Forms.CheckedListBox()
+        Me.RemoveUserButton = New System.Windows.Forms.Button()
         Me.SaveNoteButton = New System.Windows.Forms.Button()
         Me.ForwardNoteButton = New System.Windows.Forms.Button()
-        Me.PhoneButton = New System.Windows.Forms.Button()
+        Me.RemoveCalendarButton = New System.Windows.Forms.Button()
         Me.OpenCrmButton = New System.Windows.Forms.Button()
         Me.TemplateLabel = New System.Windows.Forms.Label()
         Me.EntitiesLabel = New System.Windows.Forms.Label()
         Me.StaffLabel = New System.Windows.Forms.Label()
-        Me.EntitiesListBox = New System.Windows.Forms.ListBox()
-        Me.StaffListBox = New System.Windows.Forms.ListBox()
+        Me.UserListBox = New System.Windows.Forms.ListBox()
+        Me.CalendarListBox = New System.Windows.Forms.ListBox()
         Me.LeaveTextBox = New System.Windows.Forms.TextBox()
         Me.EntityNameTextBox = New System.Windows.Forms.TextBox()
         Me.FooterLabel = New System.Windows.Forms.Label()
         Me.EntityRootTextBox = New System.Windows.Forms.TextBox()
         Me.EntityNameLabel = New System.Windows.Forms.Label()
         Me.EntityIdLabel = New System.Windows.Forms.Label()
-        Me.ProfileTextBox = New System.Windows.Forms.TextBox()
-        Me.RadminTextBox = New System.Windows.Forms.TextBox()
+        Me.NewUserTextBox = New System.Windows.Forms.TextBox()
+        Me.NewCalendarTextBox = New System.Windows.Forms.TextBox()
         Me.RefreshNotesCopyButton = New System.Windows.Forms.Button()
         Me.RefreshNotesButton = New System.Windows.Forms.Button()
         Me.MainToolTip = New System.Windows.Forms.ToolTip(Me._components)
-        Me.FileDialog = New System.Windows.Forms.OpenFileDialog()
-        Me.ClockTimer = New System.Windows.Forms.Timer(Me._components)
+        Me.IniOpenFileDialog = New System.Windows.Forms.OpenFileDialog()
+        Me.ImportStatusTimer = New System.Windows.Forms.Timer(Me._components)
         Me.RefreshTimer = New System.Windows.Forms.Timer(Me._components)
         Me.IntervalLabel = New System.Windows.Forms.Label()
         Me.PrimaryTextBox = New System.Windows.Forms.TextBox()
@@ -317,7 +317,7 @@ Partial Class SettingsForm
         Me.InstanceGroupBox.Controls.Add(Me.FolderRootTextBox)
         Me.InstanceGroupBox.Controls.Add(Me.LetterheadTextBox)
         Me.InstanceGroupBox.Controls.Add(Me.InstanceNoteTextBox)
-        Me.InstanceGroupBox.Controls.Add(Me.InstanceKeyTextBox)
+        Me.InstanceGroupBox.Controls.Add(Me.CalendarNameTextBox)
         Me.InstanceGroupBox.Controls.Add(Me.MailingAddressLabel)
         Me.InstanceGroupBox.Controls.Add(Me.AgentAddressLabel)
         Me.InstanceGroupBox.Controls.Add(Me.GroupedAddressLabel)
@@ -512,14 +512,14 @@ Partial Class SettingsForm
         Me.InstanceNoteTextBox.Size = New System.Drawing.Size(281, 20)
         Me.InstanceNoteTextBox.TabIndex = 6
         '
-        'InstanceKeyTextBox
+        'CalendarNameTextBox
         '
-        Me.InstanceKeyTextBox.Enabled = False
-        Me.InstanceKeyTextBox.Location = New System.Drawing.Point(76, 16)
-        Me.InstanceKeyTextBox.Name = "lblSrtBud"
-        Me.InstanceKeyTextBox.Size = New System.Drawing.Size(188, 20)
-        Me.InstanceKeyTextBox.TabIndex = 5
-        Me.InstanceKeyTextBox.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.CalendarNameTextBox.Enabled = False
+        Me.CalendarNameTextBox.Location = New System.Drawing.Point(76, 16)
+        Me.CalendarNameTextBox.Name = "lblSrtBud"
+        Me.CalendarNameTextBox.Size = New System.Drawing.Size(188, 20)
+        Me.CalendarNameTextBox.TabIndex = 5
+        Me.CalendarNameTextBox.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         '
         'MailingAddressLabel
         '
@@ -651,36 +651,36 @@ Partial Class SettingsForm
         Me.TicketGroupBox.Controls.Add(Me.CaptionLabel)
         Me.TicketGroupBox.Controls.Add(Me.OptionButtonC)
         Me.TicketGroupBox.Controls.Add(Me.OptionButtonB)
-        Me.TicketGroupBox.Controls.Add(Me.NotesTextBox)
+        Me.TicketGroupBox.Controls.Add(Me.lb_status)
         Me.TicketGroupBox.Controls.Add(Me.SecondaryLabel)
-        Me.TicketGroupBox.Controls.Add(Me.HelpLabel)
+        Me.TicketGroupBox.Controls.Add(Me.CountLabel)
         Me.TicketGroupBox.Controls.Add(Me.PrimaryButton)
         Me.TicketGroupBox.Controls.Add(Me.SubjectPanel)
-        Me.TicketGroupBox.Controls.Add(Me.SaveLabel)
+        Me.TicketGroupBox.Controls.Add(Me.IniPathLabel)
         Me.TicketGroupBox.Controls.Add(Me.PhoneNotesLabel)
         Me.TicketGroupBox.Controls.Add(Me.PendingNoteLabel)
         Me.TicketGroupBox.Controls.Add(Me.AccessibilityLabel)
         Me.TicketGroupBox.Controls.Add(Me.ToggleButton)
         Me.TicketGroupBox.Controls.Add(Me.BasicTicketLabel)
-        Me.TicketGroupBox.Controls.Add(Me.TemplatesListBox)
-        Me.TicketGroupBox.Controls.Add(Me.SearchPhoneButton)
+        Me.TicketGroupBox.Controls.Add(Me.MemberListBox)
+        Me.TicketGroupBox.Controls.Add(Me.RemoveUserButton)
         Me.TicketGroupBox.Controls.Add(Me.SaveNoteButton)
         Me.TicketGroupBox.Controls.Add(Me.ForwardNoteButton)
-        Me.TicketGroupBox.Controls.Add(Me.PhoneButton)
+        Me.TicketGroupBox.Controls.Add(Me.RemoveCalendarButton)
         Me.TicketGroupBox.Controls.Add(Me.OpenCrmButton)
         Me.TicketGroupBox.Controls.Add(Me.TemplateLabel)
         Me.TicketGroupBox.Controls.Add(Me.EntitiesLabel)
         Me.TicketGroupBox.Controls.Add(Me.StaffLabel)
-        Me.TicketGroupBox.Controls.Add(Me.EntitiesListBox)
-        Me.TicketGroupBox.Controls.Add(Me.StaffListBox)
+        Me.TicketGroupBox.Controls.Add(Me.UserListBox)
+        Me.TicketGroupBox.Controls.Add(Me.CalendarListBox)
         Me.TicketGroupBox.Controls.Add(Me.LeaveTextBox)
         Me.TicketGroupBox.Controls.Add(Me.EntityNameTextBox)
         Me.TicketGroupBox.Controls.Add(Me.FooterLabel)
         Me.TicketGroupBox.Controls.Add(Me.EntityRootTextBox)
         Me.TicketGroupBox.Controls.Add(Me.EntityNameLabel)
         Me.TicketGroupBox.Controls.Add(Me.EntityIdLabel)
-        Me.TicketGroupBox.Controls.Add(Me.ProfileTextBox)
-        Me.TicketGroupBox.Controls.Add(Me.RadminTextBox)
+        Me.TicketGroupBox.Controls.Add(Me.NewUserTextBox)
+        Me.TicketGroupBox.Controls.Add(Me.NewCalendarTextBox)
         Me.TicketGroupBox.Controls.Add(Me.RefreshNotesCopyButton)
         Me.TicketGroupBox.Controls.Add(Me.RefreshNotesButton)
         Me.TicketGroupBox.Location = New System.Drawing.Point(3, 1)
@@ -717,17 +717,17 @@ Partial Class SettingsForm
         Me.OptionButtonB.Text = "Open Ticket after Saving"
         Me.OptionButtonB.UseVisualStyleBackColor = True
         '
-        'NotesTextBox
+        'lb_status
         '
-        Me.NotesTextBox.BackColor = System.Drawing.SystemColors.Info
-        Me.NotesTextBox.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.NotesTextBox.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.NotesTextBox.HideSelection = False
-        Me.NotesTextBox.Location = New System.Drawing.Point(146, 665)
-        Me.NotesTextBox.Name = "ckBxCRC"
-        Me.NotesTextBox.Size = New System.Drawing.Size(601, 22)
-        Me.NotesTextBox.TabIndex = 31
-        Me.NotesTextBox.Visible = False
+        Me.lb_status.BackColor = System.Drawing.SystemColors.Info
+        Me.lb_status.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lb_status.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.lb_status.HideSelection = False
+        Me.lb_status.Location = New System.Drawing.Point(146, 665)
+        Me.lb_status.Name = "ckBxCRC"
+        Me.lb_status.Size = New System.Drawing.Size(601, 22)
+        Me.lb_status.TabIndex = 31
+        Me.lb_status.Visible = False
         '
         'SecondaryLabel
         '
@@ -738,14 +738,14 @@ Partial Class SettingsForm
         Me.SecondaryLabel.TabIndex = 43
         Me.SecondaryLabel.Text = "CRC Links for "
         '
-        'HelpLabel
+        'CountLabel
         '
-        Me.HelpLabel.AutoSize = True
-        Me.HelpLabel.Location = New System.Drawing.Point(484, 114)
-        Me.HelpLabel.Name = "ckBxGA"
-        Me.HelpLabel.Size = New System.Drawing.Size(13, 13)
-        Me.HelpLabel.TabIndex = 42
-        Me.HelpLabel.Text = "?"
+        Me.CountLabel.AutoSize = True
+        Me.CountLabel.Location = New System.Drawing.Point(484, 114)
+        Me.CountLabel.Name = "ckBxGA"
+        Me.CountLabel.Size = New System.Drawing.Size(13, 13)
+        Me.CountLabel.TabIndex = 42
+        Me.CountLabel.Text = "?"
         '
         'PrimaryButton
         '
@@ -761,7 +761,7 @@ Partial Class SettingsForm
         Me.SubjectPanel.BackColor = System.Drawing.SystemColors.Control
         Me.SubjectPanel.Controls.Add(Me.StatusLabel)
         Me.SubjectPanel.Controls.Add(Me.SubjectLabel)
-        Me.SubjectPanel.Controls.Add(Me.SubjectTextBox)
+        Me.SubjectPanel.Controls.Add(Me.AutodiscoverUrlTextBox)
         Me.SubjectPanel.Location = New System.Drawing.Point(388, 377)
         Me.SubjectPanel.Name = "grpBxCol"
         Me.SubjectPanel.Size = New System.Drawing.Size(360, 113)
@@ -785,21 +785,21 @@ Partial Class SettingsForm
         Me.SubjectLabel.TabIndex = 40
         Me.SubjectLabel.Text = "Ticket Subject:"
         '
-        'SubjectTextBox
+        'AutodiscoverUrlTextBox
         '
-        Me.SubjectTextBox.Location = New System.Drawing.Point(92, 90)
-        Me.SubjectTextBox.Name = "txt_Subject"
-        Me.SubjectTextBox.Size = New System.Drawing.Size(265, 20)
-        Me.SubjectTextBox.TabIndex = 38
+        Me.AutodiscoverUrlTextBox.Location = New System.Drawing.Point(92, 90)
+        Me.AutodiscoverUrlTextBox.Name = "txt_Subject"
+        Me.AutodiscoverUrlTextBox.Size = New System.Drawing.Size(265, 20)
+        Me.AutodiscoverUrlTextBox.TabIndex = 38
         '
-        'SaveLabel
+        'IniPathLabel
         '
-        Me.SaveLabel.AutoSize = True
-        Me.SaveLabel.Location = New System.Drawing.Point(144, 668)
-        Me.SaveLabel.Name = "btnTktSave"
-        Me.SaveLabel.Size = New System.Drawing.Size(45, 13)
-        Me.SaveLabel.TabIndex = 5
-        Me.SaveLabel.Text = "btnTktSave"
+        Me.IniPathLabel.AutoSize = True
+        Me.IniPathLabel.Location = New System.Drawing.Point(144, 668)
+        Me.IniPathLabel.Name = "btnTktSave"
+        Me.IniPathLabel.Size = New System.Drawing.Size(45, 13)
+        Me.IniPathLabel.TabIndex = 5
+        Me.IniPathLabel.Text = "btnTktSave"
         '
         'PhoneNotesLabel
         '
@@ -834,27 +834,27 @@ Partial Class SettingsForm
         Me.BasicTicketLabel.TabIndex = 34
         Me.BasicTicketLabel.Text = "Update/Edit Basic Ticket Fields"
         '
-        'TemplatesListBox
+        'MemberListBox
         '
-        Me.TemplatesListBox.FormattingEnabled = True
-        Me.TemplatesListBox.Location = New System.Drawing.Point(145, 496)
-        Me.TemplatesListBox.MultiColumn = True
-        Me.TemplatesListBox.Name = "btnListTktsTMPLS"
-        Me.TemplatesListBox.Size = New System.Drawing.Size(603, 169)
-        Me.TemplatesListBox.Sorted = True
-        Me.TemplatesListBox.TabIndex = 32
+        Me.MemberListBox.FormattingEnabled = True
+        Me.MemberListBox.Location = New System.Drawing.Point(145, 496)
+        Me.MemberListBox.MultiColumn = True
+        Me.MemberListBox.Name = "btnListTktsTMPLS"
+        Me.MemberListBox.Size = New System.Drawing.Size(603, 169)
+        Me.MemberListBox.Sorted = True
+        Me.MemberListBox.TabIndex = 32
         '
-        'SearchPhoneButton
+        'RemoveUserButton
         '
-        Me.SearchPhoneButton.Image = Global.WindowsApplication1.My.Resources.Resources.HeaderPics3
-        Me.SearchPhoneButton.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.SearchPhoneButton.Location = New System.Drawing.Point(649, 75)
-        Me.SearchPhoneButton.Name = "btnSearchPhn"
-        Me.SearchPhoneButton.Size = New System.Drawing.Size(96, 30)
-        Me.SearchPhoneButton.TabIndex = 27
-        Me.SearchPhoneButton.Text = "Search By Phone"
-        Me.SearchPhoneButton.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.SearchPhoneButton.UseVisualStyleBackColor = True
+        Me.RemoveUserButton.Image = Global.WindowsApplication1.My.Resources.Resources.HeaderPics3
+        Me.RemoveUserButton.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.RemoveUserButton.Location = New System.Drawing.Point(649, 75)
+        Me.RemoveUserButton.Name = "btnSearchPhn"
+        Me.RemoveUserButton.Size = New System.Drawing.Size(96, 30)
+        Me.RemoveUserButton.TabIndex = 27
+        Me.RemoveUserButton.Text = "Search By Phone"
+        Me.RemoveUserButton.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.RemoveUserButton.UseVisualStyleBackColor = True
         '
         'SaveNoteButton
         '
@@ -880,17 +880,17 @@ Partial Class SettingsForm
         Me.ForwardNoteButton.TextAlign = System.Drawing.ContentAlignment.BottomCenter
         Me.ForwardNoteButton.UseVisualStyleBackColor = True
         '
-        'PhoneButton
+        'RemoveCalendarButton
         '
-        Me.PhoneButton.Image = Global.WindowsApplication1.My.Resources.Resources.HeaderPics3
-        Me.PhoneButton.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.PhoneButton.Location = New System.Drawing.Point(232, 75)
-        Me.PhoneButton.Name = "btnPhone"
-        Me.PhoneButton.Size = New System.Drawing.Size(138, 30)
-        Me.PhoneButton.TabIndex = 29
-        Me.PhoneButton.Text = "Call in Phone #"
-        Me.PhoneButton.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.PhoneButton.UseVisualStyleBackColor = True
+        Me.RemoveCalendarButton.Image = Global.WindowsApplication1.My.Resources.Resources.HeaderPics3
+        Me.RemoveCalendarButton.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.RemoveCalendarButton.Location = New System.Drawing.Point(232, 75)
+        Me.RemoveCalendarButton.Name = "btnPhone"
+        Me.RemoveCalendarButton.Size = New System.Drawing.Size(138, 30)
+        Me.RemoveCalendarButton.TabIndex = 29
+        Me.RemoveCalendarButton.Text = "Call in Phone #"
+        Me.RemoveCalendarButton.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.RemoveCalendarButton.UseVisualStyleBackColor = True
         '
         'OpenCrmButton
         '
@@ -929,29 +929,29 @@ Partial Class SettingsForm
         Me.StaffLabel.TabIndex = 24
         Me.StaffLabel.Text = "INSTANCE STAFF"
         '
-        'EntitiesListBox
+        'UserListBox
         '
-        Me.EntitiesListBox.FormattingEnabled = True
-        Me.EntitiesListBox.HorizontalExtent = 500
-        Me.EntitiesListBox.HorizontalScrollbar = True
-        Me.EntitiesListBox.Location = New System.Drawing.Point(541, 110)
-        Me.EntitiesListBox.Name = "ckBxGDEnts"
-        Me.EntitiesListBox.SelectionMode = System.Windows.Forms.SelectionMode.MultiExtended
-        Me.EntitiesListBox.Size = New System.Drawing.Size(207, 225)
-        Me.EntitiesListBox.Sorted = True
-        Me.EntitiesListBox.TabIndex = 23
+        Me.UserListBox.FormattingEnabled = True
+        Me.UserListBox.HorizontalExtent = 500
+        Me.UserListBox.HorizontalScrollbar = True
+        Me.UserListBox.Location = New System.Drawing.Point(541, 110)
+        Me.UserListBox.Name = "ckBxGDEnts"
+        Me.UserListBox.SelectionMode = System.Windows.Forms.SelectionMode.MultiExtended
+        Me.UserListBox.Size = New System.Drawing.Size(207, 225)
+        Me.UserListBox.Sorted = True
+        Me.UserListBox.TabIndex = 23
         '
-        'StaffListBox
+        'CalendarListBox
         '
-        Me.StaffListBox.DrawMode = System.Windows.Forms.DrawMode.OwnerDrawFixed
-        Me.StaffListBox.FormattingEnabled = True
-        Me.StaffListBox.HorizontalExtent = 500
-        Me.StaffListBox.HorizontalScrollbar = True
-        Me.StaffListBox.Location = New System.Drawing.Point(147, 110)
-        Me.StaffListBox.Name = "ckBxNAStaff"
-        Me.StaffListBox.Size = New System.Drawing.Size(223, 225)
-        Me.StaffListBox.Sorted = True
-        Me.StaffListBox.TabIndex = 19
+        Me.CalendarListBox.DrawMode = System.Windows.Forms.DrawMode.OwnerDrawFixed
+        Me.CalendarListBox.FormattingEnabled = True
+        Me.CalendarListBox.HorizontalExtent = 500
+        Me.CalendarListBox.HorizontalScrollbar = True
+        Me.CalendarListBox.Location = New System.Drawing.Point(147, 110)
+        Me.CalendarListBox.Name = "ckBxNAStaff"
+        Me.CalendarListBox.Size = New System.Drawing.Size(223, 225)
+        Me.CalendarListBox.Sorted = True
+        Me.CalendarListBox.TabIndex = 19
         '
         'LeaveTextBox
         '
@@ -1001,21 +1001,21 @@ Partial Class SettingsForm
         Me.EntityIdLabel.TabIndex = 17
         Me.EntityIdLabel.Text = "Entity Region Label/Code:"
         '
-        'ProfileTextBox
+        'NewUserTextBox
         '
-        Me.ProfileTextBox.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.ProfileTextBox.Location = New System.Drawing.Point(541, 341)
-        Me.ProfileTextBox.Name = "btnForward"
-        Me.ProfileTextBox.Size = New System.Drawing.Size(207, 21)
-        Me.ProfileTextBox.TabIndex = 21
+        Me.NewUserTextBox.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.NewUserTextBox.Location = New System.Drawing.Point(541, 341)
+        Me.NewUserTextBox.Name = "btnForward"
+        Me.NewUserTextBox.Size = New System.Drawing.Size(207, 21)
+        Me.NewUserTextBox.TabIndex = 21
         '
-        'RadminTextBox
+        'NewCalendarTextBox
         '
-        Me.RadminTextBox.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.RadminTextBox.Location = New System.Drawing.Point(146, 341)
-        Me.RadminTextBox.Name = "btnCCrc"
-        Me.RadminTextBox.Size = New System.Drawing.Size(224, 21)
-        Me.RadminTextBox.TabIndex = 18
+        Me.NewCalendarTextBox.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.NewCalendarTextBox.Location = New System.Drawing.Point(146, 341)
+        Me.NewCalendarTextBox.Name = "btnCCrc"
+        Me.NewCalendarTextBox.Size = New System.Drawing.Size(224, 21)
+        Me.NewCalendarTextBox.TabIndex = 18
         '
         'RefreshNotesCopyButton
         '
@@ -1050,14 +1050,14 @@ Partial Class SettingsForm
         Me.MainToolTip.UseAnimation = False
         Me.MainToolTip.UseFading = False
         '
-        'FileDialog
+        'IniOpenFileDialog
         '
-        Me.FileDialog.FileName = "OpenFileDialog1"
+        Me.IniOpenFileDialog.FileName = "OpenFileDialog1"
         '
-        'ClockTimer
+        'ImportStatusTimer
         '
-        Me.ClockTimer.Enabled = True
-        Me.ClockTimer.Interval = 1000
+        Me.ImportStatusTimer.Enabled = True
+        Me.ImportStatusTimer.Interval = 1000
         '
         'RefreshTimer
         '

@@ -15,11 +15,11 @@ Partial Public NotInheritable Class SettingsForm
             lb_status.Text = "Autodiscovering Exchange URL"
             lb_status.Refresh()
             Threading.Thread.Sleep(500)
-            If txtAutodiscoverUrl.Text <> String.Empty Then
+            If AutodiscoverUrlTextBox.Text <> String.Empty Then
                 lb_status.Text = "Using autodiscover URL from settings"
                 lb_status.Refresh()
                 Threading.Thread.Sleep(1000)
-                service.Url = New Uri(txtAutodiscoverUrl.Text)
+                service.Url = New Uri(AutodiscoverUrlTextBox.Text)
             Else
                 service.AutodiscoverUrl(mailbox)
                 lb_status.Text = "Autodiscovering Exchange URL - success"
@@ -348,10 +348,10 @@ Partial Public NotInheritable Class SettingsForm
 
     Public Sub ApplyTooltips()
 
-        toolTipMain.SetToolTip(btnContactsFolder, "Select Folder for Autoaccept contacts in mailbox folder")
-        toolTipMain.SetToolTip(btnWhitelistFolder, "Select folder to autoaccept external messages from Whitelist or Safelist")
-        toolTipMain.SetToolTip(cmbSpeaker, "Select Speaker")
-        toolTipMain.SetToolTip(chkEncryptRecipient, "Encrypt messages to this recipient")
-        toolTipMain.SetToolTip(btnMergePst, "Select PST file to merge")
+        MainToolTip.SetToolTip(NewCalendarTextBox, "Select Folder for Autoaccept contacts in mailbox folder")
+        MainToolTip.SetToolTip(EntityRootTextBox, "Select folder to autoaccept external messages from Whitelist or Safelist")
+        MainToolTip.SetToolTip(CalendarListBox, "Select Speaker")
+        MainToolTip.SetToolTip(MemberListBox, "Encrypt messages to this recipient")
+        MainToolTip.SetToolTip(OpenCrmButton, "Select PST file to merge")
     End Sub
 End Class

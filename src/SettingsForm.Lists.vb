@@ -22,10 +22,10 @@ Partial Public NotInheritable Class SettingsForm
             End If
             ReloadPrimaryList()
             ReloadSecondaryList()
-            PhoneButton.Visible = False
-            DetailsPanel.Visible = False
+            RemoveCalendarButton.Visible = False
+            RemoveUserButton.Visible = False
             Me.MaximizeBox = False
-            SearchTextBox.Text = ResourceStrings.GetString(-733522466)
+            NewCalendarTextBox.Text = ResourceStrings.GetString(-733522466)
 
             ' No control sets the version any more; it can only come from the file. No id exists for
             ' this section and key, so Form1's names serve.
@@ -53,7 +53,7 @@ Partial Public NotInheritable Class SettingsForm
 
             GetLeaveTextBox().Text = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733526197), ResourceStrings.GetString(-733522417))
 
-            SetOptionButtonB.Text = _iniPath
+            IniPathLabel.Text = _iniPath
 
             GetSetting1TextBox().Text = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522748), ResourceStrings.GetString(-733522633))
             GetSetting2TextBox().Text = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522748), ResourceStrings.GetString(-733522648))
@@ -68,12 +68,12 @@ Partial Public NotInheritable Class SettingsForm
         Dim processNumber As Integer
         Dim processName As String
 
-        ProcessListBox.Items.Clear()
+        CalendarListBox.Items.Clear()
         For processNumber = 1 To CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452)))
             processName = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(processNumber))
             ' Entries of five characters or fewer are skipped, so list positions need not match
             ' INI numbers; callers look entries up by name.
-            If Len(processName) > 5 Then ProcessListBox.Items.Add(processName)
+            If Len(processName) > 5 Then CalendarListBox.Items.Add(processName)
         Next
     End Sub
 
@@ -81,10 +81,10 @@ Partial Public NotInheritable Class SettingsForm
         Dim groupNumber As Integer
         Dim groupName As String
 
-        AvailableGroupsListBox.Items.Clear()
+        UserListBox.Items.Clear()
         For groupNumber = 1 To CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522058)))
             groupName = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), CStr(groupNumber))
-            If Len(groupName) > 5 Then AvailableGroupsListBox.Items.Add(groupName)
+            If Len(groupName) > 5 Then UserListBox.Items.Add(groupName)
         Next
     End Sub
 
@@ -95,10 +95,10 @@ Partial Public NotInheritable Class SettingsForm
     Public Sub RefreshCheckedItems()
         _isLoading = True
         Try
-            AssignedGroupsListBox.Items.Clear()
-            If ProcessListBox.SelectedIndex = -1 Then Exit Sub
+            MemberListBox.Items.Clear()
+            If CalendarListBox.SelectedIndex = -1 Then Exit Sub
 
-            Dim processText As String = ProcessListBox.Text
+            Dim processText As String = CalendarListBox.Text
             Dim processIndex, processNumber, slotIndex, listIndex, groupNumber, groupIndex As Integer
             Dim groupKey, groupName As String
 
@@ -117,15 +117,15 @@ Partial Public NotInheritable Class SettingsForm
                 groupKey = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & processIndex, CStr(slotIndex))
                 If groupKey IsNot Nothing Then
                     groupName = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), groupKey)
-                    If Len(groupName) > 0 Then AssignedGroupsListBox.Items.Add(groupName)
+                    If Len(groupName) > 0 Then MemberListBox.Items.Add(groupName)
                 End If
             Next
 
-            For listIndex = 0 To AssignedGroupsListBox.Items.Count - 1
+            For listIndex = 0 To MemberListBox.Items.Count - 1
                 ' The group number is found with a case-sensitive match.
                 groupIndex = 0
                 For groupNumber = 1 To CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522058)))
-                    If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), CStr(groupNumber)) = AssignedGroupsListBox.Items(listIndex) Then
+                    If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), CStr(groupNumber)) = MemberListBox.Items(listIndex) Then
                         groupIndex = groupNumber
                         Exit For
                     End If
@@ -133,7 +133,7 @@ Partial Public NotInheritable Class SettingsForm
 
                 For slotIndex = 1 To CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522074) & processIndex))
                     If CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522074) & processIndex, CStr(slotIndex))) = groupIndex Then
-                        AssignedGroupsListBox.SetItemChecked(listIndex, True)
+                        MemberListBox.SetItemChecked(listIndex, True)
                         Exit For
                     End If
                 Next
@@ -153,7 +153,7 @@ Partial Public NotInheritable Class SettingsForm
 
     Private Sub AddPrimaryItem(sender As Object, e As EventArgs)
         ' The placeholder counts as no input; the message shows it as the example to follow.
-        If SearchTextBox.Text = ResourceStrings.GetString(-733522466) Then
+        If NewCalendarTextBox.Text = ResourceStrings.GetString(-733522466) Then
             MsgBox(ResourceStrings.GetString(-733522466))
             Exit Sub
         End If
@@ -164,25 +164,25 @@ Partial Public NotInheritable Class SettingsForm
 
         ' Duplicates are skipped without regard to case.
         For processNumber = 1 To processCount
-            If UCase(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(processNumber))) = UCase(SearchTextBox.Text) Then
+            If UCase(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(processNumber))) = UCase(NewCalendarTextBox.Text) Then
                 exists = True
                 Exit For
             End If
         Next
 
-        If Not exists AndAlso Len(SearchTextBox.Text) > 5 Then
-            If VerifyMailboxAccess(SearchTextBox.Text) Then
-                IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(processCount + 1), SearchTextBox.Text)
+        If Not exists AndAlso Len(NewCalendarTextBox.Text) > 5 Then
+            If VerifyMailboxAccess(NewCalendarTextBox.Text) Then
+                IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(processCount + 1), NewCalendarTextBox.Text)
                 ' Read back before the count is raised, so a write that did not land is never
                 ' listed; the message names the file that could not be written.
-                If UCase(Trim(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(processCount + 1)))) <> UCase(Trim(SearchTextBox.Text)) Then
+                If UCase(Trim(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(processCount + 1)))) <> UCase(Trim(NewCalendarTextBox.Text)) Then
                     MsgBox(_iniPath)
                     Exit Sub
                 End If
                 IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452), CStr(processCount + 1))
             Else
                 ' The refused path stays in the status line for a moment.
-                lb_status.Text = SearchTextBox.Text
+                lb_status.Text = NewCalendarTextBox.Text
                 lb_status.Refresh()
                 Threading.Thread.Sleep(800)
             End If
@@ -200,14 +200,14 @@ Partial Public NotInheritable Class SettingsForm
 
         ' Duplicates are matched exactly.
         For groupNumber = 1 To groupCount
-            If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), CStr(groupNumber)) = ProfileTextBox.Text Then
+            If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), CStr(groupNumber)) = NewUserTextBox.Text Then
                 exists = True
                 Exit For
             End If
         Next
 
-        If Not exists AndAlso Len(ProfileTextBox.Text) > 5 Then
-            IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), CStr(groupCount + 1), ProfileTextBox.Text)
+        If Not exists AndAlso Len(NewUserTextBox.Text) > 5 Then
+            IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), CStr(groupCount + 1), NewUserTextBox.Text)
             IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522058), CStr(groupCount + 1))
         End If
 
@@ -217,10 +217,10 @@ Partial Public NotInheritable Class SettingsForm
     End Sub
 
     Private Sub RemovePrimaryItem(sender As Object, e As EventArgs)
-        If ProcessListBox.SelectedIndex > -1 Then
+        If CalendarListBox.SelectedIndex > -1 Then
             Dim processNumber As Integer
             For processNumber = 1 To CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452)))
-                If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(processNumber)) = ProcessListBox.Items(ProcessListBox.SelectedIndex) Then
+                If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(processNumber)) = CalendarListBox.Items(CalendarListBox.SelectedIndex) Then
                     ' The entry, its member and assignment sections and their counts go.
                     WritePrivateProfileStringA(ResourceStrings.GetString(-733522230), CStr(processNumber), Nothing, _iniPath)
                     WritePrivateProfileStringA(ResourceStrings.GetString(-733522169) & processNumber, Nothing, Nothing, _iniPath)
@@ -233,34 +233,34 @@ Partial Public NotInheritable Class SettingsForm
             ReloadPrimaryList()
             RefreshCheckedItems()
             ' An emptied list takes its section and count with it.
-            If ProcessListBox.Items.Count = 0 Then
+            If CalendarListBox.Items.Count = 0 Then
                 WritePrivateProfileStringA(ResourceStrings.GetString(-733522230), Nothing, Nothing, _iniPath)
                 WritePrivateProfileStringA(ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452), Nothing, _iniPath)
             End If
         End If
-        PhoneButton.Visible = False
+        RemoveCalendarButton.Visible = False
         SortIniEntries()
         ClearStartupFlag()
     End Sub
 
     Private Sub OnCalendarSelectionChanged(sender As Object, e As EventArgs)
         ' ShowSelectedPath, wired to the same event, reloads the members.
-        If ProcessListBox.SelectedIndex = -1 Then Exit Sub
-        If Len(CStr(ProcessListBox.Items(ProcessListBox.SelectedIndex))) > 5 Then PhoneButton.Visible = True
+        If CalendarListBox.SelectedIndex = -1 Then Exit Sub
+        If Len(CStr(CalendarListBox.Items(CalendarListBox.SelectedIndex))) > 5 Then RemoveCalendarButton.Visible = True
     End Sub
 
     Private Sub OnUserSelectionChanged(sender As Object, e As EventArgs)
-        If AvailableGroupsListBox.SelectedIndex = -1 Then Exit Sub
-        If Len(CStr(AvailableGroupsListBox.Items(AvailableGroupsListBox.SelectedIndex))) > 5 Then DetailsPanel.Visible = True
+        If UserListBox.SelectedIndex = -1 Then Exit Sub
+        If Len(CStr(UserListBox.Items(UserListBox.SelectedIndex))) > 5 Then RemoveUserButton.Visible = True
         SelectMatchingEntry()
     End Sub
 
     Private Sub OnCalendarListLostFocus(sender As Object, e As EventArgs)
-        If ProcessListBox.SelectedIndex = -1 Then PhoneButton.Visible = False
+        If CalendarListBox.SelectedIndex = -1 Then RemoveCalendarButton.Visible = False
     End Sub
 
     Private Sub OnUserListLostFocus(sender As Object, e As EventArgs)
-        If AvailableGroupsListBox.SelectedIndex = -1 Then DetailsPanel.Visible = False
+        If UserListBox.SelectedIndex = -1 Then RemoveUserButton.Visible = False
     End Sub
 
     Private Sub SaveAdminEmail(sender As Object, e As EventArgs)

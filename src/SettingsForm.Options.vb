@@ -40,10 +40,10 @@ Partial Public NotInheritable Class SettingsForm
     Public Sub SelectMatchingEntry()
 
         Me._checkedIndexes.Clear()
-        If Me.GetPrimaryListBox().SelectedIndex <> -1 Then
+        If Me.UserListBox.SelectedIndex <> -1 Then
             Dim i, j, anzx As Integer
             Dim StoreID, storepath As String
-            Dim storeSTR As String = Me.GetPrimaryListBox().Text
+            Dim storeSTR As String = Me.UserListBox.Text
 
             ' Where is the store?
             anzx = 0
@@ -65,7 +65,7 @@ Partial Public NotInheritable Class SettingsForm
             StoreID = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733519935), CStr(anzx))
             Me.GetOptionsTextBox().Text = StoreID
 
-            storepath = Me.GetTargetListBox().Text
+            storepath = Me.CalendarListBox.Text
 
             For i = 1 To CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452)))
 
@@ -76,13 +76,13 @@ Partial Public NotInheritable Class SettingsForm
                     If CDbl(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & CStr(i), CStr(j))) = anzx Then
                         Dim value As String = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(i))
                         Dim j2 As Integer
-                        For j2 = 0 To Me.GetTargetListBox().Items.Count - 1
-                            If Me.GetTargetListBox().Items.Count = 0 Then
+                        For j2 = 0 To Me.CalendarListBox.Items.Count - 1
+                            If Me.CalendarListBox.Items.Count = 0 Then
                                 Exit For
                             End If
                             ' Every target item with this text is collected, so repeated names add
                             ' more than one index.
-                            If value = Me.GetTargetListBox().Items(j2) Then
+                            If value = Me.CalendarListBox.Items(j2) Then
                                 Me._checkedIndexes.Add(j2)
                             End If
                         Next j2
@@ -147,7 +147,7 @@ Partial Public NotInheritable Class SettingsForm
         ' The trimmed entry name is the INI section, and it must have at least 3 characters. The
         ' value written for a checked box is the same string that VerifyMailboxes compares against
         ' to treat a flag as on.
-        Dim Tname As String = Trim(GetEntryTextBox().Text)
+        Dim Tname As String = Trim(CalendarNameTextBox.Text)
         If Len(Tname) < 3 Then
             MsgBox(ResourceStrings.GetString(-733521087), MsgBoxStyle.OkOnly)
             Exit Sub
@@ -160,7 +160,7 @@ Partial Public NotInheritable Class SettingsForm
     End Sub
 
     Private Sub SaveSelectedIndex(sender As Object, e As EventArgs)
-        If Me.GetPrimaryListBox().SelectedIndex = -1 Then
+        If Me.UserListBox.SelectedIndex = -1 Then
             MsgBox(ResourceStrings.GetString(-733524744), MsgBoxStyle.OkOnly)
             Exit Sub
         End If
@@ -170,7 +170,7 @@ Partial Public NotInheritable Class SettingsForm
         For i = 1 To CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522058)))
             ' This match is case-sensitive, unlike the UCase match in SelectMatchingEntry, so a
             ' name differing only in case is not found here.
-            If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), CStr(i)) = Me.GetPrimaryListBox().Items(Me.GetPrimaryListBox().SelectedIndex) Then
+            If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), CStr(i)) = Me.UserListBox.Items(Me.UserListBox.SelectedIndex) Then
                 anzx = CStr(i)
                 Exit For
             End If
@@ -184,7 +184,7 @@ Partial Public NotInheritable Class SettingsForm
     End Sub
 
     Private Sub SaveAccessMode(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim Tname As String = Trim(GetEntryTextBox().Text)
+        Dim Tname As String = Trim(CalendarNameTextBox.Text)
         If Len(Tname) < 3 Then
             MsgBox(ResourceStrings.GetString(-733521087), MsgBoxStyle.OkOnly)
             Exit Sub
@@ -206,7 +206,7 @@ Partial Public NotInheritable Class SettingsForm
     End Sub
 
     Private Sub SaveSyncMode(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim Tname As String = Trim(GetEntryTextBox().Text)
+        Dim Tname As String = Trim(CalendarNameTextBox.Text)
         If Len(Tname) < 3 Then
             MsgBox(ResourceStrings.GetString(-733521087), MsgBoxStyle.OkOnly)
             Exit Sub
@@ -219,7 +219,7 @@ Partial Public NotInheritable Class SettingsForm
     End Sub
 
     Private Sub SaveFolderMode(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim Tname As String = Trim(GetEntryTextBox().Text)
+        Dim Tname As String = Trim(CalendarNameTextBox.Text)
         If Len(Tname) < 3 Then
             MsgBox(ResourceStrings.GetString(-733521087), MsgBoxStyle.OkOnly)
             Exit Sub
@@ -238,7 +238,7 @@ Partial Public NotInheritable Class SettingsForm
     End Sub
 
     Private Sub SaveArchiveMode(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim Tname As String = Trim(GetEntryTextBox().Text)
+        Dim Tname As String = Trim(CalendarNameTextBox.Text)
         If Len(Tname) < 3 Then
             MsgBox(ResourceStrings.GetString(-733521087), MsgBoxStyle.OkOnly)
             Exit Sub
@@ -251,7 +251,7 @@ Partial Public NotInheritable Class SettingsForm
     End Sub
 
     Private Sub SaveRetentionMode(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim Tname As String = Trim(GetEntryTextBox().Text)
+        Dim Tname As String = Trim(CalendarNameTextBox.Text)
         If Len(Tname) < 3 Then
             MsgBox(ResourceStrings.GetString(-733521087), MsgBoxStyle.OkOnly)
             Exit Sub
@@ -272,12 +272,12 @@ Partial Public NotInheritable Class SettingsForm
     End Sub
 
     Private Sub SaveFilterMode(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim Tname As String = Trim(GetEntryTextBox().Text)
+        Dim Tname As String = Trim(CalendarNameTextBox.Text)
         If Len(Tname) < 3 Then
             MsgBox(ResourceStrings.GetString(-733521087), MsgBoxStyle.OkOnly)
             Exit Sub
         End If
-        If GetFilterCheckBox().Checked = True Then
+        If GetOptionCheckBoxB().Checked = True Then
             IniFile.IniValue(_iniPath, Tname, ResourceStrings.GetString(-733521117), ResourceStrings.GetString(-733522525))
         Else
             IniFile.IniValue(_iniPath, Tname, ResourceStrings.GetString(-733521117), ResourceStrings.GetString(-733523170))
@@ -358,8 +358,8 @@ Partial Public NotInheritable Class SettingsForm
         Me.GetCaptionLabel().Text = ResourceStrings.GetString(-733524661)
         Me.GetCaptionLabel().Refresh()
 
-        Me.GetPrimaryListBox().SelectedItems.Clear()
-        Dim anz As Integer = Me.GetPrimaryListBox().Items.Count
+        Me.UserListBox.SelectedItems.Clear()
+        Dim anz As Integer = Me.UserListBox.Items.Count
 
         If anz < 1 Then
             MsgBox(ResourceStrings.GetString(-733524551), MsgBoxStyle.OkOnly)
@@ -402,8 +402,8 @@ Partial Public NotInheritable Class SettingsForm
                 ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
             Catch ex As Exception
 
-                GetInfoTextBox().Text = ex.ToString
-                GetInfoTextBox().Refresh()
+                lb_status.Text = ex.ToString
+                lb_status.Refresh()
                 Threading.Thread.Sleep(1000)
 
             End Try
@@ -426,7 +426,7 @@ Partial Public NotInheritable Class SettingsForm
 
         For ii = 0 To anz - 1
             Dim exists As Boolean = False
-            Tname = Me.GetPrimaryListBox().Items(ii)
+            Tname = Me.UserListBox.Items(ii)
             Me.GetCaptionLabel().Text = Tname
 
             ' Only results of type Mailbox count, so a name that resolves only to other recipient
@@ -443,9 +443,9 @@ Partial Public NotInheritable Class SettingsForm
                 Me.GetCaptionLabel().Text = Tname & ResourceStrings.GetString(-733524522)
                 ' The selection was cleared at the start, so after the loop only entries not found
                 ' are selected.
-                Me.GetPrimaryListBox().SelectedItems.Add(ii)
-                Me.GetPrimaryListBox().SelectedIndex = ii
-                Me.GetPrimaryListBox().Refresh()
+                Me.UserListBox.SelectedItems.Add(ii)
+                Me.UserListBox.SelectedIndex = ii
+                Me.UserListBox.Refresh()
                 GetCaptionLabel().Refresh()
                 ' Each missing mailbox blocks the UI thread for half a second so the highlight can
                 ' be seen. For example, 20 misses add 10 seconds.
@@ -477,7 +477,7 @@ Partial Public NotInheritable Class SettingsForm
 
             Exit Sub
         End If
-        Dim Tname As String = Trim(GetEntryTextBox().Text)
+        Dim Tname As String = Trim(CalendarNameTextBox.Text)
         If Len(Tname) < 3 Then
             MsgBox(ResourceStrings.GetString(-733521087), MsgBoxStyle.OkOnly)
             Exit Sub
@@ -531,9 +531,9 @@ Partial Public NotInheritable Class SettingsForm
     Private Sub SaveSearchText(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' Nothing is saved while _isBusy is set.
         If Not _isBusy Then
-            Dim Tname As String = Trim(GetEntryTextBox().Text)
+            Dim Tname As String = Trim(CalendarNameTextBox.Text)
             If Len(Tname) < 3 Then
-                GetSearchTextBox().Text = String.Empty
+                GetExtraTextBox().Text = String.Empty
                 ' With a short name the warnings alternate. The first change warns and returns,
                 ' and the next clears the flag and returns too, so nothing is written.
                 If Not _isDirty Then

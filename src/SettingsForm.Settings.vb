@@ -97,7 +97,7 @@ Partial Public NotInheritable Class SettingsForm
     Private Sub SaveValue1Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If _isBusy = False Then
             Dim value As String = GetValue1TextBox().Text
-            Dim account As String = Trim(GetAccountComboBox().Text)
+            Dim account As String = Trim(CalendarNameTextBox.Text)
             Dim accountLength As Integer
             accountLength = Len(account)
             'Because I use the name of the account as the section, I must make sure
@@ -126,7 +126,7 @@ Partial Public NotInheritable Class SettingsForm
     Private Sub SaveValue2Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If _isBusy = False Then
             Dim value As String = GetValue2TextBox().Text
-            Dim account As String = Trim(GetAccountComboBox().Text)
+            Dim account As String = Trim(CalendarNameTextBox.Text)
             Dim accountLength As Integer
             accountLength = Len(account)
             'Because I use the name of the account as the section, I must make sure
@@ -155,7 +155,7 @@ Partial Public NotInheritable Class SettingsForm
     Private Sub SaveValue3Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If _isBusy = False Then
             Dim value As String = GetValue3TextBox().Text
-            Dim account As String = Trim(GetAccountComboBox().Text)
+            Dim account As String = Trim(CalendarNameTextBox.Text)
             Dim accountLength As Integer
             accountLength = Len(account)
             'Because I use the name of the account as the section, I must make sure
@@ -184,7 +184,7 @@ Partial Public NotInheritable Class SettingsForm
     Private Sub SaveValue4Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If _isBusy = False Then
             Dim value As String = GetValue4TextBox().Text
-            Dim account As String = Trim(GetAccountComboBox().Text)
+            Dim account As String = Trim(CalendarNameTextBox.Text)
             Dim accountLength As Integer
             accountLength = Len(account)
             'Because I use the name of the account as the section, I must make sure
@@ -213,7 +213,7 @@ Partial Public NotInheritable Class SettingsForm
     Private Sub SaveValue5Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If _isBusy = False Then
             Dim value As String = GetValue5TextBox().Text
-            Dim account As String = Trim(GetAccountComboBox().Text)
+            Dim account As String = Trim(CalendarNameTextBox.Text)
             Dim accountLength As Integer
             accountLength = Len(account)
             'Because I use the name of the account as the section, I must make sure
@@ -242,7 +242,7 @@ Partial Public NotInheritable Class SettingsForm
     Private Sub SaveValue6Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If _isBusy = False Then
             Dim value As String = GetValue6TextBox().Text
-            Dim account As String = Trim(GetAccountComboBox().Text)
+            Dim account As String = Trim(CalendarNameTextBox.Text)
             Dim accountLength As Integer
             accountLength = Len(account)
             'Because I use the name of the account as the section, I must make sure
@@ -295,24 +295,24 @@ Partial Public NotInheritable Class SettingsForm
     End Sub
 
     Private Sub ConnectAndSyncClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        GetStatusLabel().Text = ResourceStrings.GetString(-733520930)
-        GetStatusLabel().Refresh()
-        GetConnectButton().Enabled = True
+        lb_status.Text = ResourceStrings.GetString(-733520930)
+        lb_status.Refresh()
+        ImportStatusTimer.Enabled = True
         'Save the string to the INI file
         IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522748), ResourceStrings.GetString(-733522139), String.Empty)
 
         If GetFifthCheckBox().Checked = True Then
-            If GetFolderListBox().SelectedIndex = -1 Then
+            If UserListBox.SelectedIndex = -1 Then
                 MsgBox(ResourceStrings.GetString(-733520960))
                 Exit Sub
             End If
             'get the list
             Dim folders As String = String.Empty
             Dim lastIndex As Integer
-            lastIndex = GetFolderListBox().SelectedItems.Count - 1
+            lastIndex = UserListBox.SelectedItems.Count - 1
             Dim index As Integer
             For index = 0 To lastIndex 'loop through every selected item in the list
-                folders = folders & GetFolderListBox().SelectedItems(index)
+                folders = folders & UserListBox.SelectedItems(index)
                 folders = folders & ResourceStrings.GetString(-733527036)
             Next
             'Save the string to the INI file
@@ -321,33 +321,33 @@ Partial Public NotInheritable Class SettingsForm
 
         If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522748), ResourceStrings.GetString(-733526916)) = ResourceStrings.GetString(-733522525) Then
             IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522748), ResourceStrings.GetString(-733526916), ResourceStrings.GetString(-733523170))
-            GetModeLabel().Text = ResourceStrings.GetString(-733526932)
-            GetStatusLabel().Text = String.Empty
-            GetConnectButton().Enabled = False
+            AutoRetrievalButton.Text = ResourceStrings.GetString(-733526932)
+            lb_status.Text = String.Empty
+            ImportStatusTimer.Enabled = False
             Exit Sub
         End If
 
         If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522748), ResourceStrings.GetString(-733526916)) = ResourceStrings.GetString(-733523170) Then
             IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522748), ResourceStrings.GetString(-733526916), ResourceStrings.GetString(-733522525))
-            GetModeLabel().Text = ResourceStrings.GetString(-733526951)
+            AutoRetrievalButton.Text = ResourceStrings.GetString(-733526951)
         End If
     End Sub
 
     Private Sub RefreshStatusDisplay(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522748), ResourceStrings.GetString(-733526916)) = ResourceStrings.GetString(-733522525) Then
-            GetModeLabel().Text = ResourceStrings.GetString(-733526951)
+            AutoRetrievalButton.Text = ResourceStrings.GetString(-733526951)
             Dim firstCount As Integer = CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733526969), ResourceStrings.GetString(-733526860)))
             Dim secondCount As Integer = CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733526969), ResourceStrings.GetString(-733526876)))
-            GetStatusLabel().Text = ResourceStrings.GetString(-733520930) & firstCount & ResourceStrings.GetString(-733526892) & secondCount & ResourceStrings.GetString(-733526794)
-            GetStatusLabel().Refresh()
-            GetStatusLabel().Visible = True
+            lb_status.Text = ResourceStrings.GetString(-733520930) & firstCount & ResourceStrings.GetString(-733526892) & secondCount & ResourceStrings.GetString(-733526794)
+            lb_status.Refresh()
+            lb_status.Visible = True
         ElseIf IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522748), ResourceStrings.GetString(-733526916)) = ResourceStrings.GetString(-733523170) Then
-            GetModeLabel().Text = ResourceStrings.GetString(-733526932)
-            GetStatusLabel().Text = String.Empty
-            GetStatusLabel().Refresh()
-            GetStatusLabel().Visible = False
+            AutoRetrievalButton.Text = ResourceStrings.GetString(-733526932)
+            lb_status.Text = String.Empty
+            lb_status.Refresh()
+            lb_status.Visible = False
         Else
-            GetModeLabel().Text = ResourceStrings.GetString(-733526932)
+            AutoRetrievalButton.Text = ResourceStrings.GetString(-733526932)
             IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522748), ResourceStrings.GetString(-733526916), ResourceStrings.GetString(-733523170))
         End If
 
@@ -361,7 +361,7 @@ Partial Public NotInheritable Class SettingsForm
             GetSetting2TextBox().Text = CStr(0)
         End If
 
-        GetModeLabel().Refresh()
+        AutoRetrievalButton.Refresh()
         GetSetting2TextBox().Refresh()
         GetSetting1TextBox().Refresh()
     End Sub
@@ -419,17 +419,17 @@ Partial Public NotInheritable Class SettingsForm
     Private Sub UpdateItemCount(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim pendingCount As Integer = CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733526434), ResourceStrings.GetString(-733526448)))
         If pendingCount > 0 Then
-            GetConnectButton().Enabled = False
-            GetStatusLabel().Text = ResourceStrings.GetString(-733526338) & pendingCount & ResourceStrings.GetString(-733526365)
-            GetStatusLabel().Visible = True
-            GetStatusLabel().Refresh()
-            GetConnectButton().Enabled = True
+            ImportStatusTimer.Enabled = False
+            lb_status.Text = ResourceStrings.GetString(-733526338) & pendingCount & ResourceStrings.GetString(-733526365)
+            lb_status.Visible = True
+            lb_status.Refresh()
+            ImportStatusTimer.Enabled = True
         End If
 
         Dim totalCount As Integer = 0
-        totalCount = GetCalendarListBox().Items.Count + GetFolderListBox().Items.Count
-        GetCountLabel().Text = CStr(totalCount)
-        GetCountLabel().Refresh()
+        totalCount = CalendarListBox.Items.Count + UserListBox.Items.Count
+        CountLabel.Text = CStr(totalCount)
+        CountLabel.Refresh()
     End Sub
 
     Private Sub SaveTextValue3Changed(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -467,7 +467,7 @@ Partial Public NotInheritable Class SettingsForm
     End Sub
 
     Private Sub CreateCalendarAppointment(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        If GetCalendarListBox().SelectedIndex = -1 Then
+        If CalendarListBox.SelectedIndex = -1 Then
             MsgBox(ResourceStrings.GetString(-733526324))
             Exit Sub
         End If
@@ -478,7 +478,7 @@ Partial Public NotInheritable Class SettingsForm
         Dim folder As Folder
         Dim index As Integer
         Dim userName, entryValue As String
-        Dim selectedName As String = GetCalendarListBox().Text
+        Dim selectedName As String = CalendarListBox.Text
         folderPath = String.Empty
 
         'find the folder path that belongs to the selected calendar
@@ -520,8 +520,8 @@ Partial Public NotInheritable Class SettingsForm
             Try
                 ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
             Catch ex As Exception
-                GetStatusLabel().Text = ex.ToString
-                GetStatusLabel().Refresh()
+                lb_status.Text = ex.ToString
+                lb_status.Refresh()
                 Thread.Sleep(1000)
             End Try
         End If
@@ -543,27 +543,27 @@ Partial Public NotInheritable Class SettingsForm
             ElseIf folder.FolderClass = ResourceStrings.GetString(-733520156) Then
                 Dim fullRights As EffectiveRights = EffectiveRights.CreateAssociated Or EffectiveRights.CreateContents Or EffectiveRights.CreateHierarchy Or EffectiveRights.Delete Or EffectiveRights.Modify Or EffectiveRights.Read
                 If (folder.EffectiveRights And fullRights) <> fullRights Then
-                    GetStatusLabel().Text = ResourceStrings.GetString(-733520178)
-                    GetStatusLabel().Refresh()
+                    lb_status.Text = ResourceStrings.GetString(-733520178)
+                    lb_status.Refresh()
                     Thread.Sleep(3000)
-                    GetStatusLabel().Visible = False
+                    lb_status.Visible = False
                     hasAccess = False
                 Else
-                    GetStatusLabel().Visible = False
+                    lb_status.Visible = False
                     hasAccess = True
                 End If
             Else
-                GetStatusLabel().Text = ResourceStrings.GetString(-733520022)
-                GetStatusLabel().Refresh()
+                lb_status.Text = ResourceStrings.GetString(-733520022)
+                lb_status.Refresh()
                 Thread.Sleep(3000)
-                GetStatusLabel().Visible = False
+                lb_status.Visible = False
                 hasAccess = False
             End If
         Else
-            GetStatusLabel().Text = ResourceStrings.GetString(-733519964)
-            GetStatusLabel().Refresh()
+            lb_status.Text = ResourceStrings.GetString(-733519964)
+            lb_status.Refresh()
             Thread.Sleep(3000)
-            GetStatusLabel().Visible = False
+            lb_status.Visible = False
             hasAccess = False
         End If
 

@@ -10,19 +10,19 @@ Partial Public NotInheritable Class SettingsForm
         Console.WriteLine(ResourceStrings.GetString(-733523522) & Now)
 
         ' With nothing selected, nothing is written and the lists are not reloaded.
-        If AvailableGroupsListBox.SelectedIndex >= 0 Then
+        If UserListBox.SelectedIndex >= 0 Then
 
             Dim groupIndex, processIndex, slotIndex, listIndex, memberIndex, selectedIndex As Integer
             Dim processCountText, sectionName, keyName, keyValue As String
             Dim storedGroup As Integer
 
             ' The loop is 1-based, while SelectedItems is 0-based, hence selectedIndex - 1.
-            For selectedIndex = 1 To AvailableGroupsListBox.SelectedItems.Count
+            For selectedIndex = 1 To UserListBox.SelectedItems.Count
 
-                If AvailableGroupsListBox.SelectedIndex > -1 Then
+                If UserListBox.SelectedIndex > -1 Then
 
                     For groupIndex = 1 To CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522058)), Integer)
-                        If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), CStr(groupIndex)) = AvailableGroupsListBox.SelectedItems(selectedIndex - 1) Then
+                        If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), CStr(groupIndex)) = UserListBox.SelectedItems(selectedIndex - 1) Then
 
                             sectionName = ResourceStrings.GetString(-733522139) : keyName = CStr(groupIndex) : keyValue = Nothing
                             WritePrivateProfileStringA(sectionName, keyName, keyValue, _iniPath)
@@ -73,8 +73,8 @@ Partial Public NotInheritable Class SettingsForm
             ' The lists are rebuilt and the entries compacted only after all selected groups are
             ' removed.
             ReloadSecondaryList()
-            AssignedGroupsListBox.Items.Clear()
-            DetailsPanel.Visible = False
+            MemberListBox.Items.Clear()
+            RemoveUserButton.Visible = False
             CompactIniEntries()
             ClearStartupFlag()
 
@@ -82,12 +82,12 @@ Partial Public NotInheritable Class SettingsForm
     End Sub
 
     Private Sub ReorderSelected(sender As Object, e As EventArgs)
-        If ProcessListBox.SelectedIndex = -1 Then
+        If CalendarListBox.SelectedIndex = -1 Then
             MsgBox(ResourceStrings.GetString(-733523576))
             Return
         End If
 
-        If AvailableGroupsListBox.SelectedIndex = -1 Then
+        If UserListBox.SelectedIndex = -1 Then
             MsgBox(ResourceStrings.GetString(-733523495))
             Return
         End If
@@ -99,23 +99,23 @@ Partial Public NotInheritable Class SettingsForm
         Dim memberValue As String
 
         For processNumber = 1 To CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452)), Integer)
-            If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(processNumber)) = ProcessListBox.Items(ProcessListBox.SelectedIndex) Then
+            If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(processNumber)) = CalendarListBox.Items(CalendarListBox.SelectedIndex) Then
                 processIndex = CStr(processNumber)
                 Exit For
             End If
         Next
 
-        For selectedIndex = 1 To AvailableGroupsListBox.SelectedItems.Count
-            ' Skips any selected group already shown in AssignedGroupsListBox, so one group is not
+        For selectedIndex = 1 To UserListBox.SelectedItems.Count
+            ' Skips any selected group already shown in MemberListBox, so one group is not
             ' added twice to a process.
-            For listIndex = 1 To AssignedGroupsListBox.Items.Count
-                If AvailableGroupsListBox.SelectedItems(selectedIndex - 1) = AssignedGroupsListBox.Items(listIndex - 1) Then
+            For listIndex = 1 To MemberListBox.Items.Count
+                If UserListBox.SelectedItems(selectedIndex - 1) = MemberListBox.Items(listIndex - 1) Then
                     GoTo NextSelection 'The group selected is a duplicate inside the group listed to add to.
                 End If
             Next
 
             For groupNumber = 1 To CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522058)), Integer)
-                If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), CStr(groupNumber)) = AvailableGroupsListBox.SelectedItems(selectedIndex - 1) Then
+                If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), CStr(groupNumber)) = UserListBox.SelectedItems(selectedIndex - 1) Then
                     groupIndex = CStr(groupNumber)
                     Exit For
                 End If
@@ -157,24 +157,24 @@ NextSelection:
         Dim processText, groupText, groupKey As String
         Dim processIndex, position, slotIndex, nextSlot, memberCount, processNumber, assignedCount, groupTotal As Integer
 
-        If ProcessListBox.SelectedIndex = -1 Then
+        If CalendarListBox.SelectedIndex = -1 Then
             MsgBox(ResourceStrings.GetString(-733523406))
             Return
         End If
 
-        If AssignedGroupsListBox.SelectedIndex = -1 Then
+        If MemberListBox.SelectedIndex = -1 Then
             MsgBox(ResourceStrings.GetString(-733523447))
             Return
         End If
 
-        processText = ProcessListBox.Text
+        processText = CalendarListBox.Text
 
-        groupText = AssignedGroupsListBox.Text
+        groupText = MemberListBox.Text
 
         Dim processCount As Integer = CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452)), Integer)
         processIndex = 0
         For processNumber = 1 To processCount
-            If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(processNumber)) = ProcessListBox.Items(ProcessListBox.SelectedIndex) Then
+            If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(processNumber)) = CalendarListBox.Items(CalendarListBox.SelectedIndex) Then
                 processIndex = processNumber
                 Exit For
             End If
@@ -191,7 +191,7 @@ NextSelection:
 
                 groupTotal = CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733523945)), Integer)
 
-                If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), groupKey) = AssignedGroupsListBox.Text Then
+                If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), groupKey) = MemberListBox.Text Then
 
                     Dim str1, str2, str3 As String
                     str1 = ResourceStrings.GetString(-733522169) & processIndex : str2 = CStr(slotIndex) : str3 = Nothing
@@ -246,15 +246,15 @@ NextSelection:
         IniOpenFileDialog.Title = ResourceStrings.GetString(-733523386)
         IniOpenFileDialog.FileName = ResourceStrings.GetString(-733523227)
         If IniOpenFileDialog.ShowDialog = DialogResult.OK Then
-            SetOptionButtonB.Text = IniOpenFileDialog.FileName
+            IniPathLabel.Text = IniOpenFileDialog.FileName
         End If
         ' Runs even when the dialog is cancelled, so _iniPath then takes whatever path the button
         ' already shows.
-        _iniPath = SetOptionButtonB.Text
+        _iniPath = IniPathLabel.Text
 
         ' Saves the chosen path in an INI file in the startup folder, then reloads every setting
         ' from the new file.
-        IniFile.IniValue(Application.StartupPath & ResourceStrings.GetString(-733522704), ResourceStrings.GetString(-733522719), ResourceStrings.GetString(-733522737), SetOptionButtonB.Text)
+        IniFile.IniValue(Application.StartupPath & ResourceStrings.GetString(-733522704), ResourceStrings.GetString(-733522719), ResourceStrings.GetString(-733522737), IniPathLabel.Text)
         LoadSettings()
         Return
 
@@ -268,7 +268,7 @@ NextSelection:
         Dim storedGroup As Integer
         Dim sectionName, keyName, keyValue, shiftedValue As String
 
-        Dim processText As String = ProcessListBox.Text
+        Dim processText As String = CalendarListBox.Text
 
         processIndex = 0
 
@@ -286,7 +286,7 @@ NextSelection:
 
         assignedCount = CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522074) & processIndex), Integer)
 
-        Dim selectedGroup As String = AssignedGroupsListBox.Text
+        Dim selectedGroup As String = MemberListBox.Text
 
         Dim groupCount As Integer = CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522058)), Integer)
         groupIndex = 0
@@ -375,8 +375,8 @@ NextSelection:
 
     Private Sub ClearPlaceholderText(sender As Object, e As EventArgs)
 
-        If SearchTextBox.Text = ResourceStrings.GetString(-733522466) Then
-            SearchTextBox.Text = ResourceStrings.GetString(-733523249)
+        If NewCalendarTextBox.Text = ResourceStrings.GetString(-733522466) Then
+            NewCalendarTextBox.Text = ResourceStrings.GetString(-733523249)
         End If
 
     End Sub
@@ -397,7 +397,7 @@ NextSelection:
 
         selectedText = String.Empty
 
-        selectedText = ProcessListBox.Text
+        selectedText = CalendarListBox.Text
 
         ' InStrRev returns 0 when the text is not found, and then nothing changes. Otherwise the
         ' text after the last match is shown and loaded. The match ignores case.
@@ -406,10 +406,10 @@ NextSelection:
 
             selectedText = Mid(selectedText, position + 1)
 
-            SelectedPathTextBox.Text = selectedText
-            SelectedPathTextBox.BackColor = System.Drawing.Color.White
+            CalendarNameTextBox.Text = selectedText
+            CalendarNameTextBox.BackColor = System.Drawing.Color.White
 
-            SelectedPathTextBox.Refresh()
+            CalendarNameTextBox.Refresh()
 
             LoadFromIni(selectedText)
 
@@ -419,7 +419,7 @@ NextSelection:
     Private Sub OnFirstRadioChanged(sender As Object, e As EventArgs)
         ' Writes only when this option is checked. When the option is being cleared, nothing is
         ' written.
-        If SetFifthCheckBox.Checked Then
+        If FirstModeOption.Checked Then
             ApplyMode(1)
         End If
     End Sub
@@ -467,7 +467,7 @@ NextSelection:
         If (IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733523257), ResourceStrings.GetString(-733523143))) = ResourceStrings.GetString(-733522525) Then
             ' Setting Checked can run the change handlers. ApplyMode writes nothing while
             ' _isUpdatingRadios is True.
-            SetFifthCheckBox.Checked = True
+            FirstModeOption.Checked = True
         ElseIf (IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733523257), ResourceStrings.GetString(-733523159))) = ResourceStrings.GetString(-733522525) Then
 
             SecondModeOption.Checked = True

@@ -75,8 +75,8 @@ Public Class SettingsFormTests
             "[-733522264]", "-733522283=Red", "-733522294=" & Yes, "[-733526197]", "-733522417=tenant-1",
             "[" & Import & "]", "-733522633=14", "-733522648=-5")
         Using form As SettingsForm = Open(config)
-            Assert.Equal({Board, Staff}, Texts(form.StaffListBox.Items))
-            Assert.Equal({"alice@example.com", "bob@example.com", "carol@example.com"}, Texts(form.EntitiesListBox.Items))
+            Assert.Equal({Board, Staff}, Texts(form.CalendarListBox.Items))
+            Assert.Equal({"alice@example.com", "bob@example.com", "carol@example.com"}, Texts(form.UserListBox.Items))
             Assert.Equal("gcadmin@example.com", form.EntityRootTextBox.Text)
             Assert.Equal("pw", form.EntityNameTextBox.Text)
             Assert.True(form.UnconfiguredRadioButton.Checked)
@@ -91,9 +91,9 @@ Public Class SettingsFormTests
             Assert.Equal("tenant-1", form.LeaveTextBox.Text)
             Assert.Equal("14", form.RetrievedCountTextBox.Text)
             Assert.Equal("-5", form.LastCheckTextBox.Text)       ' the "-" it looks for is hidden
-            Assert.Equal(config, form.SaveLabel.Text)
-            Assert.Equal(Placeholder, form.RadminTextBox.Text)
-            Assert.False(form.PhoneButton.Visible OrElse form.SearchPhoneButton.Visible)
+            Assert.Equal(config, form.IniPathLabel.Text)
+            Assert.Equal(Placeholder, form.NewCalendarTextBox.Text)
+            Assert.False(form.RemoveCalendarButton.Visible OrElse form.RemoveUserButton.Visible)
             ' The dialog's filter is a hidden string, which the dialog refuses before it opens.
             Assert.Throws(Of ArgumentException)(Sub() form.ToggleButton.PerformClick())
             Assert.Equal(config, Ini(Application.StartupPath & Pointer, "-733522719", "-733522737"))
@@ -125,30 +125,30 @@ Public Class SettingsFormTests
             "[" & Cals & "]", "1=" & Board, "[" & Members & "1]", "1=1", "[" & Share & "1]", "1=1",
             "[tcred]", "user=gcadmin@example.com", "password=Calendar#Admin1", "[general]", "usercount=2", "[users]", "2=x@example.com")
         Using form As SettingsForm = Open(config)
-            form.SubjectTextBox.Text = Url
-            Raise(form.RadminTextBox, "OnGotFocus", EventArgs.Empty)
-            Assert.Equal(Sep, form.RadminTextBox.Text)
-            form.RadminTextBox.Text = "/Office_1/Staff"
-            PressEnter(form.RadminTextBox)
+            form.AutodiscoverUrlTextBox.Text = Url
+            Raise(form.NewCalendarTextBox, "OnGotFocus", EventArgs.Empty)
+            Assert.Equal(Sep, form.NewCalendarTextBox.Text)
+            form.NewCalendarTextBox.Text = "/Office_1/Staff"
+            PressEnter(form.NewCalendarTextBox)
             Assert.Equal("/Office_1/Staff", Ini(config, Cals, "2"))
             Assert.Equal("2", Ini(config, Idx, CalCount))
-            Assert.Equal({"/Office_1/Staff", Board}, Texts(form.StaffListBox.Items).OrderBy(Function(t) t.Length))
+            Assert.Equal({"/Office_1/Staff", Board}, Texts(form.CalendarListBox.Items).OrderBy(Function(t) t.Length))
             Assert.Equal("x@example.com", Ini(config, "users", "1"))      ' SortIniEntries, on its own sections
             Assert.Equal("1", Ini(config, "general", "usercount"))
             Assert.Equal(Yes, Ini(config, "Signal", "ReloadUsers"))
-            form.PhoneButton.PerformClick()                                  ' hidden until a calendar is selected
-            Assert.Equal(2, form.StaffListBox.Items.Count)
-            form.StaffListBox.SelectedIndex = form.StaffListBox.Items.IndexOf(Board)
-            form.PhoneButton.PerformClick()
-            Assert.Equal({"/Office_1/Staff"}, Texts(form.StaffListBox.Items))
+            form.RemoveCalendarButton.PerformClick()                                  ' hidden until a calendar is selected
+            Assert.Equal(2, form.CalendarListBox.Items.Count)
+            form.CalendarListBox.SelectedIndex = form.CalendarListBox.Items.IndexOf(Board)
+            form.RemoveCalendarButton.PerformClick()
+            Assert.Equal({"/Office_1/Staff"}, Texts(form.CalendarListBox.Items))
             Assert.Null(Ini(config, Cals, "1"))
             Assert.Null(Ini(config, Members & "1", "1"))
             Assert.Null(Ini(config, Share & "1", "1"))
             Assert.Null(Ini(config, Idx, MemberCount & "1"))
-            Assert.False(form.PhoneButton.Visible)
-            form.StaffListBox.SelectedIndex = 0
-            form.PhoneButton.PerformClick()
-            Assert.Empty(form.StaffListBox.Items)
+            Assert.False(form.RemoveCalendarButton.Visible)
+            form.CalendarListBox.SelectedIndex = 0
+            form.RemoveCalendarButton.PerformClick()
+            Assert.Empty(form.CalendarListBox.Items)
             Assert.DoesNotContain("[" & Cals & "]", File.ReadAllText(config))
             Assert.Null(Ini(config, Idx, CalCount))
         End Using
@@ -159,25 +159,25 @@ Public Class SettingsFormTests
     Public Sub AddUsersCompactsThenDeletesSeveralSelectedAtOnce()
         Dim config As String = TwoCalendars("[general]", "groupcount=2", "[groups]", "2=team@example.com")
         Using form As SettingsForm = Open(config)
-            form.ProfileTextBox.Text = "dave@example.com"
+            form.NewUserTextBox.Text = "dave@example.com"
             form.RefreshNotesCopyButton.PerformClick()
-            form.ProfileTextBox.Text = "erin@example.com"
-            PressEnter(form.ProfileTextBox)
+            form.NewUserTextBox.Text = "erin@example.com"
+            PressEnter(form.NewUserTextBox)
             Assert.Equal("dave@example.com", Ini(config, Users, "4"))
             Assert.Equal("erin@example.com", Ini(config, Users, "5"))
             Assert.Equal("5", Ini(config, Idx, UserCount))
             Assert.Equal("team@example.com", Ini(config, "groups", "1"))   ' CompactIniEntries, on its own sections
             Assert.Equal("1", Ini(config, "general", "groupcount"))
-            form.EntitiesListBox.SetSelected(0, True)
-            form.EntitiesListBox.SetSelected(2, True)
-            Assert.True(form.SearchPhoneButton.Visible)
-            form.SearchPhoneButton.PerformClick()
-            Assert.Equal({"bob@example.com", "dave@example.com", "erin@example.com"}, Texts(form.EntitiesListBox.Items))
+            form.UserListBox.SetSelected(0, True)
+            form.UserListBox.SetSelected(2, True)
+            Assert.True(form.RemoveUserButton.Visible)
+            form.RemoveUserButton.PerformClick()
+            Assert.Equal({"bob@example.com", "dave@example.com", "erin@example.com"}, Texts(form.UserListBox.Items))
             Assert.Null(Ini(config, Users, "1"))
             Assert.Null(Ini(config, Users, "3"))
             Assert.Null(Ini(config, Members & "1", "1"))
             Assert.Equal("2", Ini(config, Members & "1", "2"))
-            Assert.False(form.SearchPhoneButton.Visible)
+            Assert.False(form.RemoveUserButton.Visible)
             Assert.Equal(Yes, Ini(config, "Signal", "ReloadUsers"))
         End Using
     End Sub
@@ -187,15 +187,15 @@ Public Class SettingsFormTests
     Public Sub ACalendarShowsMembersNameAndSettingsAUserItsCalendarsAndInfo()
         Dim config As String = TwoCalendars("[" & StaffName & "]", "-733521387=secret", "-733521186=" & Yes, "[-733519935]", "1=desk 4")
         Using form As SettingsForm = Open(config)
-            form.StaffListBox.SelectedIndex = 1
-            Assert.Equal({"alice@example.com", "bob@example.com"}, Texts(form.TemplatesListBox.Items))
-            Assert.Equal({"bob@example.com"}, Texts(form.TemplatesListBox.CheckedItems))
-            Assert.Equal(StaffName, form.InstanceKeyTextBox.Text)
+            form.CalendarListBox.SelectedIndex = 1
+            Assert.Equal({"alice@example.com", "bob@example.com"}, Texts(form.MemberListBox.Items))
+            Assert.Equal({"bob@example.com"}, Texts(form.MemberListBox.CheckedItems))
+            Assert.Equal(StaffName, form.CalendarNameTextBox.Text)
             Assert.Equal("secret", form.InstanceNoteTextBox.Text)
             Assert.True(form.SecondaryCheckBox.Checked)
-            form.EntitiesListBox.SelectedIndex = 0
-            Assert.True(DrawnRed(form.StaffListBox, 1))
-            Assert.False(DrawnRed(form.StaffListBox, 0))
+            form.UserListBox.SelectedIndex = 0
+            Assert.True(DrawnRed(form.CalendarListBox, 1))
+            Assert.False(DrawnRed(form.CalendarListBox, 0))
             Assert.Equal("desk 4", form.OptionsTextBox.Text)
             form.OptionsTextBox.Text = "desk 5"
             Assert.Equal("desk 5", Ini(config, "-733519935", "1"))
@@ -212,27 +212,27 @@ Public Class SettingsFormTests
             "[" & Cals & "]", "1=" & Staff, "[" & Users & "]", "1=alice@example.com", "2=bob@example.com", "3=carol@example.com",
             "[" & Members & "1]", "1=1", "3=2", "[" & Share & "1]", "1=1", "2=2")
         Using form As SettingsForm = Open(config)
-            form.EntitiesListBox.SetSelected(1, True)
-            form.EntitiesListBox.SetSelected(2, True)
-            form.StaffListBox.SelectedIndex = 0
+            form.UserListBox.SetSelected(1, True)
+            form.UserListBox.SetSelected(2, True)
+            form.CalendarListBox.SelectedIndex = 0
             form.ForwardNoteButton.PerformClick()                   ' bob is a member already
             Assert.Equal({"1", "2", "3", Nothing}, {"1", "2", "3", "4"}.Select(Function(k) Ini(config, Members & "1", k)))
             Assert.Equal("3", Ini(config, Idx, MemberCount & "1"))
-            Assert.Equal({"alice@example.com", "bob@example.com", "carol@example.com"}, Texts(form.TemplatesListBox.Items))
-            form.TemplatesListBox.SelectedIndex = 0
-            form.TemplatesListBox.SetItemChecked(0, False)
+            Assert.Equal({"alice@example.com", "bob@example.com", "carol@example.com"}, Texts(form.MemberListBox.Items))
+            form.MemberListBox.SelectedIndex = 0
+            form.MemberListBox.SetItemChecked(0, False)
             Assert.Equal({"2", Nothing}, {"1", "2"}.Select(Function(k) Ini(config, Share & "1", k)))
             Assert.Equal("1", Ini(config, Idx, Share & "1"))
-            form.TemplatesListBox.SelectedIndex = 2
-            form.TemplatesListBox.SetItemChecked(2, True)
+            form.MemberListBox.SelectedIndex = 2
+            form.MemberListBox.SetItemChecked(2, True)
             Assert.Equal("3", Ini(config, Share & "1", "2"))
-            form.TemplatesListBox.SelectedIndex = 1
+            form.MemberListBox.SelectedIndex = 1
             form.SaveNoteButton.PerformClick()
             Assert.Equal({"1", "3", Nothing}, {"1", "2", "3"}.Select(Function(k) Ini(config, Members & "1", k)))
             Assert.Equal("2", Ini(config, Idx, MemberCount & "1"))
             Assert.Null(Ini(config, Share & "1", "1"))
-            Assert.Equal({"alice@example.com", "carol@example.com"}, Texts(form.TemplatesListBox.Items))
-            Assert.Equal({"carol@example.com"}, Texts(form.TemplatesListBox.CheckedItems))
+            Assert.Equal({"alice@example.com", "carol@example.com"}, Texts(form.MemberListBox.Items))
+            Assert.Equal({"carol@example.com"}, Texts(form.MemberListBox.CheckedItems))
             INIWrapper.WriteINIValue(config, Users, "2", "Bob@example.com")     ' edited by hand: the case differs
             form.ForwardNoteButton.PerformClick()                                ' bob matches no stored name: nothing added
             Assert.Equal("2", Ini(config, Idx, MemberCount & "1"))
@@ -252,7 +252,7 @@ Public Class SettingsFormTests
             form.NinthCheckBox.Checked = True
             Assert.Equal({ShortName, ShortName}, closer.Messages)
             closer.Messages.Clear()
-            form.StaffListBox.SelectedIndex = 0
+            form.CalendarListBox.SelectedIndex = 0
             Dim one As TextBox() = {form.InstanceNoteTextBox, form.LetterheadTextBox, form.MailingAddressTextBox}
             Dim two As TextBox() = {form.FolderRootTextBox, form.GroupedAddressTextBox, form.AgentAddressTextBox}
             For Each box As TextBox In one
@@ -311,8 +311,8 @@ Public Class SettingsFormTests
             form.FifthCheckBox.Checked = True
             form.AutoRetrievalButton.PerformClick()
             Assert.Equal({"-733520960"}, closer.Messages)
-            form.EntitiesListBox.SetSelected(0, True)
-            form.EntitiesListBox.SetSelected(2, True)
+            form.UserListBox.SetSelected(0, True)
+            form.UserListBox.SetSelected(2, True)
             form.AutoRetrievalButton.PerformClick()
             Assert.Equal("alice@example.com-733527036carol@example.com-733527036", Ini(config, Import, Users))
             Assert.Equal(Yes, Ini(config, Import, ImportNow))
@@ -323,8 +323,8 @@ Public Class SettingsFormTests
             INIWrapper.WriteINIValue(config, "-733526969", "-733526860", "4")
             INIWrapper.WriteINIValue(config, "-733526969", "-733526876", "17")
             Dim counts As String = "-733520930" & "4" & "-733526892" & "17" & "-733526794"
-            PumpUntil(Function() form.NotesTextBox.Text = counts)
-            Assert.Equal(counts, form.NotesTextBox.Text)
+            PumpUntil(Function() form.lb_status.Text = counts)
+            Assert.Equal(counts, form.lb_status.Text)
             form.AutoRetrievalButton.PerformClick()
             Assert.Equal(No, Ini(config, Import, ImportNow))
             Assert.Equal("-733526932", form.AutoRetrievalButton.Text)
@@ -353,9 +353,9 @@ Public Class SettingsFormTests
             form.PrimaryCheckBox.Checked = False
             Assert.Equal(No, Ini(config, "-733522264", "-733522294"))
             Dim unlicensed As String = "-733526338" & "2" & "-733526365"
-            PumpUntil(Function() form.NotesTextBox.Text = unlicensed)
-            Assert.Equal(unlicensed, form.NotesTextBox.Text)
-            Assert.Equal("5", form.HelpLabel.Text)
+            PumpUntil(Function() form.lb_status.Text = unlicensed)
+            Assert.Equal(unlicensed, form.lb_status.Text)
+            Assert.Equal("5", form.CountLabel.Text)
         End Using
     End Sub
 
@@ -367,17 +367,17 @@ Public Class SettingsFormTests
             "[" & Users & "]", "1=anna.berg@example.com", "2=nobody@example.com", "3=tom.weber@example.com",
             "[" & Admin & "]", "-733522600=gcadmin@example.com", "-733522551=Calendar#Admin1")
         Using form As SettingsForm = Open(config), closer As New ModalCloser()
-            form.SubjectTextBox.Text = Url
+            form.AutodiscoverUrlTextBox.Text = Url
             form.PrimaryButton.PerformClick()
             Assert.Equal({"-733526324"}, closer.Messages)
-            form.StaffListBox.SelectedIndex = 0
+            form.CalendarListBox.SelectedIndex = 0
             form.PrimaryButton.PerformClick()
             ' The calendar class it compares with is hidden, so the folder counts as no calendar.
-            Assert.Equal("-733520022", form.NotesTextBox.Text)
+            Assert.Equal("-733520022", form.lb_status.Text)
             Assert.Empty(Directory.GetFiles(Path.Combine(store, "public", "Office_1", "Staff"), "*.item"))
             form.OptionButtonC.PerformClick()
             ' The prefix of the name it resolves is hidden, so no user resolves and all stay selected.
-            Assert.Equal(Texts(form.EntitiesListBox.Items), Texts(form.EntitiesListBox.SelectedItems))
+            Assert.Equal(Texts(form.UserListBox.Items), Texts(form.UserListBox.SelectedItems))
             Assert.Equal("", form.CaptionLabel.Text)
             Dim service As New Ews.ExchangeService() With {.Url = New Uri(Url), .Credentials = New Ews.WebCredentials("gcadmin@example.com", "Calendar#Admin1")}
             form.ListContactGroups(service)                        ' its item class is hidden: no group is found
@@ -387,13 +387,13 @@ Public Class SettingsFormTests
             Assert.False(CBool(validate.Invoke(form, {Nothing, Nothing, Nothing, Net.Security.SslPolicyErrors.RemoteCertificateChainErrors})))
             ' A calendar (its class as the stand-in names it) where gcadmin has full rights and may view private items too (64).
             File.WriteAllLines(Path.Combine(store, "public", "Office_1", "Staff", "folder.ini"), {"Class=-733520156", "[Rights]", "gcadmin@example.com=127"})
-            form.StaffListBox.SelectedIndex = 0
+            form.CalendarListBox.SelectedIndex = 0
             form.PrimaryButton.PerformClick()
             Assert.Single(Directory.GetFiles(Path.Combine(store, "public", "Office_1", "Staff"), "*.item"))
             Assert.Equal("-733526257/Office_1/Staff", closer.Messages.Last())
             ' A wrong password: both jobs report the failed connection and return, the caption cleared.
             INIWrapper.WriteINIValue(config, Admin, "-733522551", "wrong")
-            form.SubjectTextBox.Text = ""                          ' autodiscover checks the password too
+            form.AutodiscoverUrlTextBox.Text = ""                          ' autodiscover checks the password too
             form.PrimaryButton.PerformClick()
             form.OptionButtonC.PerformClick()
             Assert.Equal({"-733523763", "-733523763"}, closer.Messages.Where(Function(m) m = "-733523763"))
@@ -416,7 +416,7 @@ Public Class SettingsFormTests
             Assert.Equal({"", StaffName & ",alice@example.com,bob@example.com,", "733523249Board,bob@example.com,"}, File.ReadAllLines(csv).Skip(1))
             closer.Messages.Clear()
             Dim calendarFile As String = config & "-733524402" & StaffName & "-733524410"
-            form.StaffListBox.SelectedIndex = 1
+            form.CalendarListBox.SelectedIndex = 1
             form.ExtraButton.PerformClick()
             Assert.Equal({"-733524475"}, closer.Messages)
             Assert.False(File.Exists(calendarFile))
@@ -457,19 +457,19 @@ Public Class SettingsFormTests
         NewStore()
         Dim config As String = NewConfig("[" & Idx & "]", CalCount & "=1", "[" & Cals & "]", "1=/Office_1/Staff")
         Using form As SettingsForm = Open(config), closer As New ModalCloser()
-            form.SubjectTextBox.Text = Url
+            form.AutodiscoverUrlTextBox.Text = Url
             For Each path As String In {Placeholder, "/OFFICE_1/STAFF", "/Off", "/Office_1/Notes"}
-                form.RadminTextBox.Text = path
+                form.NewCalendarTextBox.Text = path
                 form.RefreshNotesButton.PerformClick()
             Next
             Assert.Equal({Placeholder, "Please configure login details in Settings"}, closer.Messages)
             INIWrapper.WriteINIValue(config, "tcred", "user", "gcadmin@example.com")
             INIWrapper.WriteINIValue(config, "tcred", "password", "Calendar#Admin1")
             form.RefreshNotesButton.PerformClick()
-            Assert.Equal("/Office_1/Notes", form.NotesTextBox.Text)
+            Assert.Equal("/Office_1/Notes", form.lb_status.Text)
             Assert.Equal(2, closer.Messages.Count)
             Assert.Equal("1", Ini(config, Idx, CalCount))
-            Assert.Equal({"/Office_1/Staff"}, Texts(form.StaffListBox.Items))
+            Assert.Equal({"/Office_1/Staff"}, Texts(form.CalendarListBox.Items))
         End Using
     End Sub
 
@@ -479,12 +479,12 @@ Public Class SettingsFormTests
         Using form As SettingsForm = Open(config), closer As New ModalCloser()
             form.ForwardNoteButton.PerformClick()
             form.SaveNoteButton.PerformClick()
-            form.StaffListBox.SelectedIndex = 1
+            form.CalendarListBox.SelectedIndex = 1
             form.ForwardNoteButton.PerformClick()
             form.SaveNoteButton.PerformClick()
             form.OptionsTextBox.Text = "desk"
             Assert.Equal({"-733523576", "-733523406", "-733523495", "-733523447", "-733524744"}, closer.Messages)
-            Assert.Equal({"alice@example.com", "bob@example.com"}, Texts(form.TemplatesListBox.Items))
+            Assert.Equal({"alice@example.com", "bob@example.com"}, Texts(form.MemberListBox.Items))
             Assert.Equal("2", Ini(config, Idx, MemberCount & "1"))
             Assert.Null(Ini(config, "-733519935", "1"))
         End Using
@@ -509,8 +509,8 @@ Public Class SettingsFormTests
             File.WriteAllLines(Application.StartupPath & Pointer, {"[-733522719]", "-733522737=x"})
             Using form As New SettingsForm()
                 form.Show()
-                Assert.Equal({"local@example.com"}, Texts(form.EntitiesListBox.Items))
-                Assert.Equal(config, form.SaveLabel.Text)
+                Assert.Equal({"local@example.com"}, Texts(form.UserListBox.Items))
+                Assert.Equal(config, form.IniPathLabel.Text)
             End Using
         Finally
             File.Delete(config)
