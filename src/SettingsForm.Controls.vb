@@ -371,22 +371,22 @@ Partial Public NotInheritable Class SettingsForm
         AddHandler Me.Load, AddressOf SettingsForm_Load
 
         ' Calendars, users and members.
-        AddHandler CalendarListBox.DrawItem, AddressOf StaffListBox_DrawItem
+        AddHandler CalendarListBox.DrawItem, AddressOf CalendarListBox_DrawItem
         AddHandler CalendarListBox.SelectedIndexChanged, AddressOf ShowSelectedPath
         AddHandler CalendarListBox.SelectedIndexChanged, AddressOf OnCalendarSelectionChanged
         AddHandler CalendarListBox.LostFocus, AddressOf OnCalendarListLostFocus
         AddHandler UserListBox.SelectedIndexChanged, AddressOf OnUserSelectionChanged
         AddHandler UserListBox.LostFocus, AddressOf OnUserListLostFocus
         AddHandler MemberListBox.ItemCheck, AddressOf OnItemCheck
-        AddHandler RefreshNotesButton.Click, AddressOf AddPrimaryItem
+        AddHandler RefreshNotesButton.Click, AddressOf AddCalendar
         AddHandler NewCalendarTextBox.GotFocus, AddressOf ClearPlaceholderText
-        AddHandler NewCalendarTextBox.KeyPress, AddressOf OnSearchKeyPress
-        AddHandler RemoveCalendarButton.Click, AddressOf RemovePrimaryItem
-        AddHandler RefreshNotesCopyButton.Click, AddressOf AddSecondaryItem
-        AddHandler NewUserTextBox.KeyPress, AddressOf OnListKeyPress
-        AddHandler RemoveUserButton.Click, AddressOf HandleRemoveClick
-        AddHandler ForwardNoteButton.Click, AddressOf ReorderSelected
-        AddHandler SaveNoteButton.Click, AddressOf DeleteSelectedEntry
+        AddHandler NewCalendarTextBox.KeyPress, AddressOf OnNewCalendarKeyPress
+        AddHandler RemoveCalendarButton.Click, AddressOf RemoveCalendar
+        AddHandler RefreshNotesCopyButton.Click, AddressOf AddUser
+        AddHandler NewUserTextBox.KeyPress, AddressOf OnNewUserKeyPress
+        AddHandler RemoveUserButton.Click, AddressOf RemoveSelectedUsers
+        AddHandler ForwardNoteButton.Click, AddressOf AddSelectedMembers
+        AddHandler SaveNoteButton.Click, AddressOf RemoveSelectedMember
 
         ' Config file, credentials and global settings.
         AddHandler ToggleButton.Click, AddressOf BrowseForIniFile
@@ -395,10 +395,10 @@ Partial Public NotInheritable Class SettingsForm
         AddHandler LeaveTextBox.TextChanged, AddressOf SaveDisplayName
         AddHandler PrimaryTextBox.TextChanged, AddressOf SaveTextValue3Changed
         AddHandler SecondaryTextBox.TextChanged, AddressOf SaveTextValue4Changed
-        AddHandler PrimaryCheckBox.CheckedChanged, AddressOf SaveCheckOption
-        AddHandler FifthTextBox.TextChanged, AddressOf SaveDomain
+        AddHandler PrimaryCheckBox.CheckedChanged, AddressOf SaveDeleteOthers
+        AddHandler FifthTextBox.TextChanged, AddressOf SaveLicenseEmail
         AddHandler ThirdTextBox.TextChanged, AddressOf SaveServerAddress
-        AddHandler NumericInterval.ValueChanged, AddressOf SaveComboSelection
+        AddHandler NumericInterval.ValueChanged, AddressOf SaveServerLoad
         AddHandler FourthButton.Click, AddressOf ToggleWidth
 
         ' Private-appointment mode and logging.
@@ -416,7 +416,7 @@ Partial Public NotInheritable Class SettingsForm
         AddHandler GroupedAddressTextBox.TextChanged, AddressOf SaveValue4Click
         AddHandler AgentAddressTextBox.TextChanged, AddressOf SaveValue5Click
         AddHandler MailingAddressTextBox.TextChanged, AddressOf SaveValue6Click
-        AddHandler ExtraTextBox.TextChanged, AddressOf SaveSearchText
+        AddHandler ExtraTextBox.TextChanged, AddressOf SaveExtraText
         AddHandler SecondaryCheckBox.CheckedChanged, AddressOf SaveRetentionMode
         AddHandler NinthCheckBox.CheckedChanged, AddressOf SaveLoginMode
         AddHandler OptionCheckBoxA.CheckedChanged, AddressOf SaveAccessMode
@@ -425,10 +425,10 @@ Partial Public NotInheritable Class SettingsForm
         AddHandler ExtraCheckBoxA.CheckedChanged, AddressOf SaveArchiveMode
         AddHandler ExtraCheckBoxB.CheckedChanged, AddressOf SaveSyncMode
         AddHandler ExtraButton.Click, AddressOf OpenOrCreateConfig
-        AddHandler OptionsTextBox.TextChanged, AddressOf SaveSelectedIndex
+        AddHandler OptionsTextBox.TextChanged, AddressOf SaveUserInfo
 
         ' Import and the two timers.
-        AddHandler AutoRetrievalButton.Click, AddressOf ConnectAndSyncClick
+        AddHandler AutoRetrievalButton.Click, AddressOf ToggleImport
         AddHandler FifthCheckBox.CheckedChanged, AddressOf OnOptionOneChecked
         AddHandler SixthCheckBox.CheckedChanged, AddressOf OnOptionTwoChecked
         AddHandler RetrievedCountTextBox.TextChanged, AddressOf SaveTextValue1Changed
@@ -453,7 +453,7 @@ Partial Public NotInheritable Class SettingsForm
         ApplyTooltips()
     End Sub
 
-    Private Sub StaffListBox_DrawItem(ByVal sender As Object, ByVal e As DrawItemEventArgs)
+    Private Sub CalendarListBox_DrawItem(ByVal sender As Object, ByVal e As DrawItemEventArgs)
         If e.Index < 0 Then Return
         e.DrawBackground()
         ' SelectMatchingEntry collects the list positions (boxed Integers) of the calendars that

@@ -6,8 +6,8 @@ Partial Public NotInheritable Class SettingsForm
     Public Sub LoadSettings()
         _isUpdatingRadios = True
         Try
-            LoadSettings2()
-            LoadCheckboxStates()
+            LoadPrivateMode()
+            LoadLogSettings()
 
             EntityRootTextBox.Text = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522587), ResourceStrings.GetString(-733522600))
             ' A stored password that has to be decoded is not shown.
@@ -20,8 +20,8 @@ Partial Public NotInheritable Class SettingsForm
             If CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452))) = 0 Then
                 IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452), CStr(0))
             End If
-            ReloadPrimaryList()
-            ReloadSecondaryList()
+            ReloadCalendarList()
+            ReloadUserList()
             RemoveCalendarButton.Visible = False
             RemoveUserButton.Visible = False
             Me.MaximizeBox = False
@@ -41,7 +41,7 @@ Partial Public NotInheritable Class SettingsForm
             GetPrimaryTextBox().Text = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522341), ResourceStrings.GetString(-733522358))
             GetFifthTextBox().Text = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522245), ResourceStrings.GetString(-733522513))
             GetSecondaryTextBox().Text = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522264), ResourceStrings.GetString(-733522283))
-            ' SaveCheckOption writes both states, so both are loaded.
+            ' SaveDeleteOthers writes both states, so both are loaded.
             GetPrimaryCheckBox().Checked = (IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522264), ResourceStrings.GetString(-733522294)) = ResourceStrings.GetString(-733522525))
 
             ' Without a stored word the box shows the key's own word.
@@ -64,7 +64,7 @@ Partial Public NotInheritable Class SettingsForm
         End Try
     End Sub
 
-    Public Sub ReloadPrimaryList()
+    Public Sub ReloadCalendarList()
         Dim processNumber As Integer
         Dim processName As String
 
@@ -77,7 +77,7 @@ Partial Public NotInheritable Class SettingsForm
         Next
     End Sub
 
-    Public Sub ReloadSecondaryList()
+    Public Sub ReloadUserList()
         Dim groupNumber As Integer
         Dim groupName As String
 
@@ -92,7 +92,7 @@ Partial Public NotInheritable Class SettingsForm
     ''' Lists the members of the selected process and ticks those in its assignment section.
     ''' _isLoading keeps OnItemCheck from writing the ticks back.
     ''' </summary>
-    Public Sub RefreshCheckedItems()
+    Public Sub ReloadMemberList()
         _isLoading = True
         Try
             MemberListBox.Items.Clear()
@@ -144,14 +144,14 @@ Partial Public NotInheritable Class SettingsForm
     End Sub
 
     ''' <summary>
-    ''' Despite the name, it sets the reload signal, which the calendar service consumes. No id
-    ''' exists for this section and key, so Form1's names serve.
+    ''' Sets the reload signal, which the calendar service consumes. No id exists for this section
+    ''' and key, so Form1's names serve.
     ''' </summary>
-    Public Sub ClearStartupFlag()
+    Public Sub SignalReloadUsers()
         IniFile.IniValue(_iniPath, "Signal", "ReloadUsers", ResourceStrings.GetString(-733522525))
     End Sub
 
-    Private Sub AddPrimaryItem(sender As Object, e As EventArgs)
+    Private Sub AddCalendar(sender As Object, e As EventArgs)
         ' The placeholder counts as no input; the message shows it as the example to follow.
         If NewCalendarTextBox.Text = ResourceStrings.GetString(-733522466) Then
             MsgBox(ResourceStrings.GetString(-733522466))
@@ -188,12 +188,12 @@ Partial Public NotInheritable Class SettingsForm
             End If
         End If
 
-        ReloadPrimaryList()
+        ReloadCalendarList()
         SortIniEntries()
-        ClearStartupFlag()
+        SignalReloadUsers()
     End Sub
 
-    Private Sub AddSecondaryItem(sender As Object, e As EventArgs)
+    Private Sub AddUser(sender As Object, e As EventArgs)
         Dim groupCount As Integer = CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522058)))
         Dim groupNumber As Integer
         Dim exists As Boolean = False
@@ -211,12 +211,12 @@ Partial Public NotInheritable Class SettingsForm
             IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522058), CStr(groupCount + 1))
         End If
 
-        ReloadSecondaryList()
+        ReloadUserList()
         CompactIniEntries()
-        ClearStartupFlag()
+        SignalReloadUsers()
     End Sub
 
-    Private Sub RemovePrimaryItem(sender As Object, e As EventArgs)
+    Private Sub RemoveCalendar(sender As Object, e As EventArgs)
         If CalendarListBox.SelectedIndex > -1 Then
             Dim processNumber As Integer
             For processNumber = 1 To CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452)))
@@ -230,8 +230,8 @@ Partial Public NotInheritable Class SettingsForm
                     Exit For
                 End If
             Next
-            ReloadPrimaryList()
-            RefreshCheckedItems()
+            ReloadCalendarList()
+            ReloadMemberList()
             ' An emptied list takes its section and count with it.
             If CalendarListBox.Items.Count = 0 Then
                 WritePrivateProfileStringA(ResourceStrings.GetString(-733522230), Nothing, Nothing, _iniPath)
@@ -240,7 +240,7 @@ Partial Public NotInheritable Class SettingsForm
         End If
         RemoveCalendarButton.Visible = False
         SortIniEntries()
-        ClearStartupFlag()
+        SignalReloadUsers()
     End Sub
 
     Private Sub OnCalendarSelectionChanged(sender As Object, e As EventArgs)

@@ -92,11 +92,11 @@ Partial Public NotInheritable Class SettingsForm
 
             ' The reload runs only after _checkedIndexes is rebuilt. With no selection, the
             ' indexes stay cleared and nothing is reloaded.
-            Call ReloadPrimaryList()
+            Call ReloadCalendarList()
         End If
     End Sub
 
-    Private Sub SaveDomain(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SaveLicenseEmail(ByVal sender As System.Object, ByVal e As System.EventArgs)
         IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522245), ResourceStrings.GetString(-733522513), GetFifthTextBox().Text)
     End Sub
 
@@ -159,7 +159,7 @@ Partial Public NotInheritable Class SettingsForm
         End If
     End Sub
 
-    Private Sub SaveSelectedIndex(sender As Object, e As EventArgs)
+    Private Sub SaveUserInfo(sender As Object, e As EventArgs)
         If Me.UserListBox.SelectedIndex = -1 Then
             MsgBox(ResourceStrings.GetString(-733524744), MsgBoxStyle.OkOnly)
             Exit Sub
@@ -528,7 +528,7 @@ Partial Public NotInheritable Class SettingsForm
         My.Forms.HelpForm.ShowDialog()
     End Sub
 
-    Private Sub SaveSearchText(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SaveExtraText(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' Nothing is saved while _isBusy is set.
         If Not _isBusy Then
             Dim Tname As String = Trim(CalendarNameTextBox.Text)

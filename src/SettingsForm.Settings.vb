@@ -10,7 +10,7 @@ Partial Public NotInheritable Class SettingsForm
     Private _isDirty As Boolean
     Private _isBusy As Boolean
 
-    Public Sub LoadFromIni(ByVal section As String)
+    Public Sub LoadCalendarSettings(ByVal section As String)
         _isBusy = True
 
         GetValue1TextBox().Text = IniFile.IniValue(_iniPath, section, ResourceStrings.GetString(-733521387))
@@ -282,7 +282,7 @@ Partial Public NotInheritable Class SettingsForm
         End If
     End Sub
 
-    Public Sub LoadCheckboxStates()
+    Public Sub LoadLogSettings()
         'read from the INI to get the last selection
         If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733520996), ResourceStrings.GetString(-733521010)) = ResourceStrings.GetString(-733521023) Then
             GetOption1RadioButton().Checked = True
@@ -294,7 +294,7 @@ Partial Public NotInheritable Class SettingsForm
         End If
     End Sub
 
-    Private Sub ConnectAndSyncClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToggleImport(ByVal sender As System.Object, ByVal e As System.EventArgs)
         lb_status.Text = ResourceStrings.GetString(-733520930)
         lb_status.Refresh()
         ImportStatusTimer.Enabled = True
@@ -411,7 +411,7 @@ Partial Public NotInheritable Class SettingsForm
         End Try
     End Sub
 
-    Private Sub SaveComboSelection(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SaveServerLoad(ByVal sender As System.Object, ByVal e As System.EventArgs)
         'save the string to the INI file
         IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522432), ResourceStrings.GetString(-733522321), CStr(GetIntervalControl().Value))
     End Sub
@@ -457,7 +457,7 @@ Partial Public NotInheritable Class SettingsForm
         IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522264), ResourceStrings.GetString(-733522283), GetSecondaryTextBox().Text)
     End Sub
 
-    Private Sub SaveCheckOption(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SaveDeleteOthers(ByVal sender As System.Object, ByVal e As System.EventArgs)
         'save the string to the INI file
         If GetPrimaryCheckBox().Checked = True Then
             IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522264), ResourceStrings.GetString(-733522294), ResourceStrings.GetString(-733522525))

@@ -5,7 +5,7 @@ Partial Public NotInheritable Class SettingsForm
     Private _isLoading As Boolean
     Private _isUpdatingRadios As Boolean
 
-    Private Sub HandleRemoveClick(sender As Object, e As EventArgs)
+    Private Sub RemoveSelectedUsers(sender As Object, e As EventArgs)
 
         Console.WriteLine(ResourceStrings.GetString(-733523522) & Now)
 
@@ -72,16 +72,16 @@ Partial Public NotInheritable Class SettingsForm
             Next 'Count
             ' The lists are rebuilt and the entries compacted only after all selected groups are
             ' removed.
-            ReloadSecondaryList()
+            ReloadUserList()
             MemberListBox.Items.Clear()
             RemoveUserButton.Visible = False
             CompactIniEntries()
-            ClearStartupFlag()
+            SignalReloadUsers()
 
         End If
     End Sub
 
-    Private Sub ReorderSelected(sender As Object, e As EventArgs)
+    Private Sub AddSelectedMembers(sender As Object, e As EventArgs)
         If CalendarListBox.SelectedIndex = -1 Then
             MsgBox(ResourceStrings.GetString(-733523576))
             Return
@@ -148,12 +148,12 @@ NextSelection:
             End If
         Next
         IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522151) & processIndex, CStr(nextSlot - 1))
-        RefreshCheckedItems()
-        ClearStartupFlag()
+        ReloadMemberList()
+        SignalReloadUsers()
 
     End Sub
 
-    Private Sub DeleteSelectedEntry(sender As Object, e As EventArgs)
+    Private Sub RemoveSelectedMember(sender As Object, e As EventArgs)
         Dim processText, groupText, groupKey As String
         Dim processIndex, position, slotIndex, nextSlot, memberCount, processNumber, assignedCount, groupTotal As Integer
 
@@ -234,7 +234,7 @@ NextSelection:
 
             IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522151) & processIndex, CStr(nextSlot - 1))
 
-            RefreshCheckedItems()
+            ReloadMemberList()
 
         End If
     End Sub
@@ -363,11 +363,11 @@ NextSelection:
 
     End Sub
 
-    Private Sub OnListKeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub OnNewUserKeyPress(sender As Object, e As KeyPressEventArgs)
         ' Chr(13) is the Enter key.
         If e.KeyChar = Chr(13) Then
 
-            AddSecondaryItem(Me, Nothing)
+            AddUser(Me, Nothing)
 
         End If
 
@@ -381,10 +381,10 @@ NextSelection:
 
     End Sub
 
-    Private Sub OnSearchKeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub OnNewCalendarKeyPress(sender As Object, e As KeyPressEventArgs)
         If e.KeyChar = Chr(13) Then
 
-            AddPrimaryItem(Me, Nothing)
+            AddCalendar(Me, Nothing)
 
         End If
     End Sub
@@ -393,7 +393,7 @@ NextSelection:
         Dim position As Integer
         Dim selectedText As String
 
-        RefreshCheckedItems()
+        ReloadMemberList()
 
         selectedText = String.Empty
 
@@ -411,7 +411,7 @@ NextSelection:
 
             CalendarNameTextBox.Refresh()
 
-            LoadFromIni(selectedText)
+            LoadCalendarSettings(selectedText)
 
         End If
     End Sub
@@ -461,7 +461,7 @@ NextSelection:
         End Select
     End Sub
 
-    Public Sub LoadSettings2()
+    Public Sub LoadPrivateMode()
         ' Checked in a fixed order: the first key with the marking value wins. If none match, no
         ' option is changed.
         If (IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733523257), ResourceStrings.GetString(-733523143))) = ResourceStrings.GetString(-733522525) Then
