@@ -65,31 +65,31 @@ Partial Public NotInheritable Class SettingsForm
     End Sub
 
     Public Sub ReloadCalendarList()
-        Dim processNumber As Integer
-        Dim processName As String
+        Dim calendarNumber As Integer
+        Dim calendarName As String
 
         CalendarListBox.Items.Clear()
-        For processNumber = 1 To CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452)))
-            processName = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(processNumber))
+        For calendarNumber = 1 To CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452)))
+            calendarName = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(calendarNumber))
             ' Entries of five characters or fewer are skipped, so list positions need not match
             ' INI numbers; callers look entries up by name.
-            If Len(processName) > 5 Then CalendarListBox.Items.Add(processName)
+            If Len(calendarName) > 5 Then CalendarListBox.Items.Add(calendarName)
         Next
     End Sub
 
     Public Sub ReloadUserList()
-        Dim groupNumber As Integer
-        Dim groupName As String
+        Dim userNumber As Integer
+        Dim userName As String
 
         UserListBox.Items.Clear()
-        For groupNumber = 1 To CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522058)))
-            groupName = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), CStr(groupNumber))
-            If Len(groupName) > 5 Then UserListBox.Items.Add(groupName)
+        For userNumber = 1 To CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522058)))
+            userName = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), CStr(userNumber))
+            If Len(userName) > 5 Then UserListBox.Items.Add(userName)
         Next
     End Sub
 
     ''' <summary>
-    ''' Lists the members of the selected process and ticks those in its assignment section.
+    ''' Lists the members of the selected calendar and ticks those in its assignment section.
     ''' _isLoading keeps OnItemCheck from writing the ticks back.
     ''' </summary>
     Public Sub ReloadMemberList()
@@ -98,41 +98,41 @@ Partial Public NotInheritable Class SettingsForm
             MemberListBox.Items.Clear()
             If CalendarListBox.SelectedIndex = -1 Then Exit Sub
 
-            Dim processText As String = CalendarListBox.Text
-            Dim processIndex, processNumber, slotIndex, listIndex, groupNumber, groupIndex As Integer
-            Dim groupKey, groupName As String
+            Dim calendarText As String = CalendarListBox.Text
+            Dim calendarIndex, calendarNumber, slotIndex, listIndex, userNumber, userIndex As Integer
+            Dim userKey, userName As String
 
-            ' The process is matched without regard to case; if none matches, the sections for
+            ' The calendar is matched without regard to case; if none matches, the sections for
             ' number 0 are read.
-            processIndex = 0
-            For processNumber = 1 To CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452)))
-                If UCase(processText) = UCase(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(processNumber))) Then
-                    processIndex = processNumber
+            calendarIndex = 0
+            For calendarNumber = 1 To CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452)))
+                If UCase(calendarText) = UCase(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(calendarNumber))) Then
+                    calendarIndex = calendarNumber
                     Exit For
                 End If
             Next
 
-            ' Members are stored as group numbers and shown by name.
-            For slotIndex = 1 To CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522151) & processIndex))
-                groupKey = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & processIndex, CStr(slotIndex))
-                If groupKey IsNot Nothing Then
-                    groupName = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), groupKey)
-                    If Len(groupName) > 0 Then MemberListBox.Items.Add(groupName)
+            ' Members are stored as user numbers and shown by name.
+            For slotIndex = 1 To CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522151) & calendarIndex))
+                userKey = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & calendarIndex, CStr(slotIndex))
+                If userKey IsNot Nothing Then
+                    userName = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), userKey)
+                    If Len(userName) > 0 Then MemberListBox.Items.Add(userName)
                 End If
             Next
 
             For listIndex = 0 To MemberListBox.Items.Count - 1
-                ' The group number is found with a case-sensitive match.
-                groupIndex = 0
-                For groupNumber = 1 To CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522058)))
-                    If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), CStr(groupNumber)) = MemberListBox.Items(listIndex) Then
-                        groupIndex = groupNumber
+                ' The user number is found with a case-sensitive match.
+                userIndex = 0
+                For userNumber = 1 To CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522058)))
+                    If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), CStr(userNumber)) = MemberListBox.Items(listIndex) Then
+                        userIndex = userNumber
                         Exit For
                     End If
                 Next
 
-                For slotIndex = 1 To CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522074) & processIndex))
-                    If CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522074) & processIndex, CStr(slotIndex))) = groupIndex Then
+                For slotIndex = 1 To CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522074) & calendarIndex))
+                    If CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522074) & calendarIndex, CStr(slotIndex))) = userIndex Then
                         MemberListBox.SetItemChecked(listIndex, True)
                         Exit For
                     End If
@@ -158,13 +158,13 @@ Partial Public NotInheritable Class SettingsForm
             Exit Sub
         End If
 
-        Dim processCount As Integer = CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452)))
-        Dim processNumber As Integer
+        Dim calendarCount As Integer = CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452)))
+        Dim calendarNumber As Integer
         Dim exists As Boolean = False
 
         ' Duplicates are skipped without regard to case.
-        For processNumber = 1 To processCount
-            If UCase(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(processNumber))) = UCase(NewCalendarTextBox.Text) Then
+        For calendarNumber = 1 To calendarCount
+            If UCase(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(calendarNumber))) = UCase(NewCalendarTextBox.Text) Then
                 exists = True
                 Exit For
             End If
@@ -172,14 +172,14 @@ Partial Public NotInheritable Class SettingsForm
 
         If Not exists AndAlso Len(NewCalendarTextBox.Text) > 5 Then
             If VerifyMailboxAccess(NewCalendarTextBox.Text) Then
-                IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(processCount + 1), NewCalendarTextBox.Text)
+                IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(calendarCount + 1), NewCalendarTextBox.Text)
                 ' Read back before the count is raised, so a write that did not land is never
                 ' listed; the message names the file that could not be written.
-                If UCase(Trim(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(processCount + 1)))) <> UCase(Trim(NewCalendarTextBox.Text)) Then
+                If UCase(Trim(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(calendarCount + 1)))) <> UCase(Trim(NewCalendarTextBox.Text)) Then
                     MsgBox(_iniPath)
                     Exit Sub
                 End If
-                IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452), CStr(processCount + 1))
+                IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452), CStr(calendarCount + 1))
             Else
                 ' The refused path stays in the status line for a moment.
                 lb_status.Text = NewCalendarTextBox.Text
@@ -194,21 +194,21 @@ Partial Public NotInheritable Class SettingsForm
     End Sub
 
     Private Sub AddUser(sender As Object, e As EventArgs)
-        Dim groupCount As Integer = CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522058)))
-        Dim groupNumber As Integer
+        Dim userCount As Integer = CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522058)))
+        Dim userNumber As Integer
         Dim exists As Boolean = False
 
         ' Duplicates are matched exactly.
-        For groupNumber = 1 To groupCount
-            If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), CStr(groupNumber)) = NewUserTextBox.Text Then
+        For userNumber = 1 To userCount
+            If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), CStr(userNumber)) = NewUserTextBox.Text Then
                 exists = True
                 Exit For
             End If
         Next
 
         If Not exists AndAlso Len(NewUserTextBox.Text) > 5 Then
-            IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), CStr(groupCount + 1), NewUserTextBox.Text)
-            IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522058), CStr(groupCount + 1))
+            IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), CStr(userCount + 1), NewUserTextBox.Text)
+            IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522058), CStr(userCount + 1))
         End If
 
         ReloadUserList()
@@ -218,15 +218,15 @@ Partial Public NotInheritable Class SettingsForm
 
     Private Sub RemoveCalendar(sender As Object, e As EventArgs)
         If CalendarListBox.SelectedIndex > -1 Then
-            Dim processNumber As Integer
-            For processNumber = 1 To CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452)))
-                If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(processNumber)) = CalendarListBox.Items(CalendarListBox.SelectedIndex) Then
+            Dim calendarNumber As Integer
+            For calendarNumber = 1 To CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452)))
+                If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(calendarNumber)) = CalendarListBox.Items(CalendarListBox.SelectedIndex) Then
                     ' The entry, its member and assignment sections and their counts go.
-                    WritePrivateProfileStringA(ResourceStrings.GetString(-733522230), CStr(processNumber), Nothing, _iniPath)
-                    WritePrivateProfileStringA(ResourceStrings.GetString(-733522169) & processNumber, Nothing, Nothing, _iniPath)
-                    WritePrivateProfileStringA(ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522151) & processNumber, Nothing, _iniPath)
-                    WritePrivateProfileStringA(ResourceStrings.GetString(-733522074) & processNumber, Nothing, Nothing, _iniPath)
-                    WritePrivateProfileStringA(ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522074) & processNumber, Nothing, _iniPath)
+                    WritePrivateProfileStringA(ResourceStrings.GetString(-733522230), CStr(calendarNumber), Nothing, _iniPath)
+                    WritePrivateProfileStringA(ResourceStrings.GetString(-733522169) & calendarNumber, Nothing, Nothing, _iniPath)
+                    WritePrivateProfileStringA(ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522151) & calendarNumber, Nothing, _iniPath)
+                    WritePrivateProfileStringA(ResourceStrings.GetString(-733522074) & calendarNumber, Nothing, Nothing, _iniPath)
+                    WritePrivateProfileStringA(ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522074) & calendarNumber, Nothing, _iniPath)
                     Exit For
                 End If
             Next

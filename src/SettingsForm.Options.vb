@@ -8,7 +8,7 @@ Partial Public NotInheritable Class SettingsForm
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Holds target list positions collected by SelectMatchingEntry. It is cleared on every call.
+    ''' Holds calendar list positions collected by SelectMatchingEntry. It is cleared on every call.
     ''' </summary>
     Private _checkedIndexes As ArrayList
     ''' <summary>
@@ -35,7 +35,7 @@ Partial Public NotInheritable Class SettingsForm
 
     ''' <summary>
     ''' Finds the INI number of the selected entry, shows its stored options, then rebuilds
-    ''' _checkedIndexes with the target list positions of every group containing that entry.
+    ''' _checkedIndexes with the calendar list positions of every calendar containing that entry.
     ''' </summary>
     Public Sub SelectMatchingEntry()
 
@@ -70,9 +70,9 @@ Partial Public NotInheritable Class SettingsForm
             For i = 1 To CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452)))
 
                 For j = 1 To CInt(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522151) & CStr(i)))
-                    ' Group members are stored as entry numbers, so a group counts as a match when
-                    ' it lists the number found above. A group that lists the number twice adds
-                    ' its target index twice.
+                    ' Calendar members are stored as entry numbers, so a calendar counts as a match when
+                    ' it lists the number found above. A calendar that lists the number twice adds
+                    ' its list index twice.
                     If CDbl(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & CStr(i), CStr(j))) = anzx Then
                         Dim value As String = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(i))
                         Dim j2 As Integer
@@ -80,7 +80,7 @@ Partial Public NotInheritable Class SettingsForm
                             If Me.CalendarListBox.Items.Count = 0 Then
                                 Exit For
                             End If
-                            ' Every target item with this text is collected, so repeated names add
+                            ' Every calendar list item with this text is collected, so repeated names add
                             ' more than one index.
                             If value = Me.CalendarListBox.Items(j2) Then
                                 Me._checkedIndexes.Add(j2)

@@ -12,36 +12,36 @@ Partial Public NotInheritable Class SettingsForm
         ' With nothing selected, nothing is written and the lists are not reloaded.
         If UserListBox.SelectedIndex >= 0 Then
 
-            Dim groupIndex, processIndex, slotIndex, listIndex, memberIndex, selectedIndex As Integer
-            Dim processCountText, sectionName, keyName, keyValue As String
-            Dim storedGroup As Integer
+            Dim userIndex, calendarIndex, slotIndex, listIndex, memberIndex, selectedIndex As Integer
+            Dim calendarCountText, sectionName, keyName, keyValue As String
+            Dim storedUser As Integer
 
             ' The loop is 1-based, while SelectedItems is 0-based, hence selectedIndex - 1.
             For selectedIndex = 1 To UserListBox.SelectedItems.Count
 
                 If UserListBox.SelectedIndex > -1 Then
 
-                    For groupIndex = 1 To CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522058)), Integer)
-                        If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), CStr(groupIndex)) = UserListBox.SelectedItems(selectedIndex - 1) Then
+                    For userIndex = 1 To CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522058)), Integer)
+                        If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), CStr(userIndex)) = UserListBox.SelectedItems(selectedIndex - 1) Then
 
-                            sectionName = ResourceStrings.GetString(-733522139) : keyName = CStr(groupIndex) : keyValue = Nothing
+                            sectionName = ResourceStrings.GetString(-733522139) : keyName = CStr(userIndex) : keyValue = Nothing
                             WritePrivateProfileStringA(sectionName, keyName, keyValue, _iniPath)
 
-                            processCountText = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452))
+                            calendarCountText = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452))
 
-                            For processIndex = 1 To CType(processCountText, Integer)
-                                ' Removes the deleted group's number from every process's
+                            For calendarIndex = 1 To CType(calendarCountText, Integer)
+                                ' Removes the deleted user's number from every calendar's
                                 ' assignment section. The deletion leaves an empty slot, and the
                                 ' count keys are not changed here.
-                                storedGroup = 0
+                                storedUser = 0
 
-                                For slotIndex = 1 To CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522074) & processIndex), Integer)
-                                    storedGroup = CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522074) & processIndex, CStr(slotIndex)), Integer)
+                                For slotIndex = 1 To CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522074) & calendarIndex), Integer)
+                                    storedUser = CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522074) & calendarIndex, CStr(slotIndex)), Integer)
 
-                                    If groupIndex = storedGroup Then
-                                        sectionName = ResourceStrings.GetString(-733522074) & processIndex : keyName = CStr(slotIndex) : keyValue = Nothing
+                                    If userIndex = storedUser Then
+                                        sectionName = ResourceStrings.GetString(-733522074) & calendarIndex : keyName = CStr(slotIndex) : keyValue = Nothing
 
-                                        '***Remove the Group
+                                        '***Remove the user
                                         WritePrivateProfileStringA(sectionName, keyName, keyValue, _iniPath)
                                     End If
                                 Next
@@ -49,11 +49,11 @@ Partial Public NotInheritable Class SettingsForm
 
                             Console.WriteLine(ResourceStrings.GetString(-733523537) & Now)
 
-                            ' Does the same for each process's member section, reusing the process
+                            ' Does the same for each calendar's member section, reusing the calendar
                             ' count read before either loop.
-                            For listIndex = 1 To CType(processCountText, Integer)
+                            For listIndex = 1 To CType(calendarCountText, Integer)
                                 For memberIndex = 1 To CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522151) & listIndex), Integer)
-                                    If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & listIndex, CStr(memberIndex)) = groupIndex Then
+                                    If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & listIndex, CStr(memberIndex)) = userIndex Then
 
                                         sectionName = ResourceStrings.GetString(-733522169) & listIndex : keyName = CStr(memberIndex) : keyValue = Nothing
                                         WritePrivateProfileStringA(sectionName, keyName, keyValue, _iniPath)
@@ -62,7 +62,7 @@ Partial Public NotInheritable Class SettingsForm
                                 Next
                             Next
 
-                            ' Only the first group number that has this name is removed for each
+                            ' Only the first user number that has this name is removed for each
                             ' selected item.
                             Exit For
 
@@ -70,7 +70,7 @@ Partial Public NotInheritable Class SettingsForm
                     Next
                 End If
             Next 'Count
-            ' The lists are rebuilt and the entries compacted only after all selected groups are
+            ' The lists are rebuilt and the entries compacted only after all selected users are
             ' removed.
             ReloadUserList()
             MemberListBox.Items.Clear()
@@ -92,70 +92,70 @@ Partial Public NotInheritable Class SettingsForm
             Return
         End If
 
-        Dim processIndex As String = String.Empty
-        Dim slotIndex, nextSlot, processNumber, selectedIndex, groupNumber, listIndex As Integer
-        Dim groupIndex As String = String.Empty
+        Dim calendarIndex As String = String.Empty
+        Dim slotIndex, nextSlot, calendarNumber, selectedIndex, userNumber, listIndex As Integer
+        Dim userIndex As String = String.Empty
         Dim memberCount As Integer
         Dim memberValue As String
 
-        For processNumber = 1 To CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452)), Integer)
-            If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(processNumber)) = CalendarListBox.Items(CalendarListBox.SelectedIndex) Then
-                processIndex = CStr(processNumber)
+        For calendarNumber = 1 To CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452)), Integer)
+            If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(calendarNumber)) = CalendarListBox.Items(CalendarListBox.SelectedIndex) Then
+                calendarIndex = CStr(calendarNumber)
                 Exit For
             End If
         Next
 
         For selectedIndex = 1 To UserListBox.SelectedItems.Count
-            ' Skips any selected group already shown in MemberListBox, so one group is not
-            ' added twice to a process.
+            ' Skips any selected user already shown in MemberListBox, so one user is not
+            ' added twice to a calendar.
             For listIndex = 1 To MemberListBox.Items.Count
                 If UserListBox.SelectedItems(selectedIndex - 1) = MemberListBox.Items(listIndex - 1) Then
-                    GoTo NextSelection 'The group selected is a duplicate inside the group listed to add to.
+                    GoTo NextSelection 'The user selected is a duplicate inside the calendar listed to add to.
                 End If
             Next
 
-            For groupNumber = 1 To CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522058)), Integer)
-                If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), CStr(groupNumber)) = UserListBox.SelectedItems(selectedIndex - 1) Then
-                    groupIndex = CStr(groupNumber)
+            For userNumber = 1 To CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522058)), Integer)
+                If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), CStr(userNumber)) = UserListBox.SelectedItems(selectedIndex - 1) Then
+                    userIndex = CStr(userNumber)
                     Exit For
                 End If
             Next
 
-            ' Stops adding the remaining selections when either the process or the group number
+            ' Stops adding the remaining selections when either the calendar or the user number
             ' was not found.
-            If Not (Val(processIndex) > 0 And Val(groupIndex) > 0) Then Exit For
+            If Not (Val(calendarIndex) > 0 And Val(userIndex) > 0) Then Exit For
 
-            '***Add a group selected to the group in the process.
-            memberCount = CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522151) & processIndex), Integer)
-            ' Appends the group at count + 1, then stores the new count.
-            IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & processIndex, CStr(memberCount + 1), groupIndex)
-            IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522151) & processIndex, CStr(memberCount + 1))
+            '***Add a user selected to the members of the calendar.
+            memberCount = CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522151) & calendarIndex), Integer)
+            ' Appends the user at count + 1, then stores the new count.
+            IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & calendarIndex, CStr(memberCount + 1), userIndex)
+            IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522151) & calendarIndex, CStr(memberCount + 1))
 NextSelection:
         Next
 
-        Dim memberCountText As String = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522151) & processIndex)
+        Dim memberCountText As String = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522151) & calendarIndex)
         nextSlot = 1
         ' Packs the remaining members into slots 1, 2, 3 and so on, without gaps. Example: members
         ' 1=4, 2 empty, 3=6 become 1=4, 2=6, and the count becomes 2.
         For slotIndex = 1 To CInt(memberCountText)
-            memberValue = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & processIndex, CStr(slotIndex))
+            memberValue = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & calendarIndex, CStr(slotIndex))
             If memberValue <> String.Empty Then
-                IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & processIndex, CStr(nextSlot), memberValue)
+                IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & calendarIndex, CStr(nextSlot), memberValue)
                 ' Clears the old key only when the value actually moved. When slotIndex equals
                 ' nextSlot, clearing would erase the value just written.
-                If slotIndex <> nextSlot Then IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & processIndex, CStr(slotIndex), Nothing)
+                If slotIndex <> nextSlot Then IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & calendarIndex, CStr(slotIndex), Nothing)
                 nextSlot = nextSlot + 1
             End If
         Next
-        IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522151) & processIndex, CStr(nextSlot - 1))
+        IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522151) & calendarIndex, CStr(nextSlot - 1))
         ReloadMemberList()
         SignalReloadUsers()
 
     End Sub
 
     Private Sub RemoveSelectedMember(sender As Object, e As EventArgs)
-        Dim processText, groupText, groupKey As String
-        Dim processIndex, position, slotIndex, nextSlot, memberCount, processNumber, assignedCount, groupTotal As Integer
+        Dim calendarText, userText, userKey As String
+        Dim calendarIndex, position, slotIndex, nextSlot, memberCount, calendarNumber, assignedCount, userTotal As Integer
 
         If CalendarListBox.SelectedIndex = -1 Then
             MsgBox(ResourceStrings.GetString(-733523406))
@@ -167,72 +167,72 @@ NextSelection:
             Return
         End If
 
-        processText = CalendarListBox.Text
+        calendarText = CalendarListBox.Text
 
-        groupText = MemberListBox.Text
+        userText = MemberListBox.Text
 
-        Dim processCount As Integer = CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452)), Integer)
-        processIndex = 0
-        For processNumber = 1 To processCount
-            If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(processNumber)) = CalendarListBox.Items(CalendarListBox.SelectedIndex) Then
-                processIndex = processNumber
+        Dim calendarCount As Integer = CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452)), Integer)
+        calendarIndex = 0
+        For calendarNumber = 1 To calendarCount
+            If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(calendarNumber)) = CalendarListBox.Items(CalendarListBox.SelectedIndex) Then
+                calendarIndex = calendarNumber
                 Exit For
             End If
         Next
 
-        ' A non-zero processIndex means the selected process was found; otherwise nothing is
+        ' A non-zero calendarIndex means the selected calendar was found; otherwise nothing is
         ' changed.
-        If processIndex Then
+        If calendarIndex Then
 
-            memberCount = CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522151) & processIndex), Integer)
-            groupKey = String.Empty
+            memberCount = CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522151) & calendarIndex), Integer)
+            userKey = String.Empty
             For slotIndex = 1 To memberCount
-                groupKey = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & processIndex, CStr(slotIndex))
+                userKey = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & calendarIndex, CStr(slotIndex))
 
-                groupTotal = CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733523945)), Integer)
+                userTotal = CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733523945)), Integer)
 
-                If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), groupKey) = MemberListBox.Text Then
+                If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), userKey) = MemberListBox.Text Then
 
                     Dim str1, str2, str3 As String
-                    str1 = ResourceStrings.GetString(-733522169) & processIndex : str2 = CStr(slotIndex) : str3 = Nothing
+                    str1 = ResourceStrings.GetString(-733522169) & calendarIndex : str2 = CStr(slotIndex) : str3 = Nothing
                     WritePrivateProfileStringA(str1, str2, str3, _iniPath)
 
-                    ' After Exit For, groupKey keeps the matched group's number, which the next
+                    ' After Exit For, userKey keeps the matched user's number, which the next
                     ' loop looks up in the assignment section.
                     Exit For
                 End If
             Next
 
-            assignedCount = CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522074) & processIndex), Integer)
+            assignedCount = CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522074) & calendarIndex), Integer)
             position = 0
             For slotIndex = 1 To assignedCount
-                If CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522074) & processIndex, CStr(slotIndex)), Integer) = groupKey Then
+                If CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522074) & calendarIndex, CStr(slotIndex)), Integer) = userKey Then
                     position = slotIndex
                     Exit For
                 End If
             Next
 
-            ' The assignment key is deleted only when the group was found there.
+            ' The assignment key is deleted only when the user was found there.
             If position > 0 Then
                 Dim strA, strB, strC As String
-                strA = ResourceStrings.GetString(-733522074) & processIndex : strB = CStr(position) : strC = Nothing
+                strA = ResourceStrings.GetString(-733522074) & calendarIndex : strB = CStr(position) : strC = Nothing
                 WritePrivateProfileStringA(strA, strB, strC, _iniPath)
             End If
 
             nextSlot = 1
             For slotIndex = 1 To memberCount
-                groupKey = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & processIndex, CStr(slotIndex))
+                userKey = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & calendarIndex, CStr(slotIndex))
 
-                If groupKey = String.Empty Then
+                If userKey = String.Empty Then
                 Else
-                    IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & processIndex, CStr(nextSlot), groupKey)
+                    IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & calendarIndex, CStr(nextSlot), userKey)
 
-                    If slotIndex <> nextSlot Then IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & processIndex, CStr(slotIndex), Nothing)
+                    If slotIndex <> nextSlot Then IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & calendarIndex, CStr(slotIndex), Nothing)
                     nextSlot = nextSlot + 1
                 End If
             Next
 
-            IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522151) & processIndex, CStr(nextSlot - 1))
+            IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522151) & calendarIndex, CStr(nextSlot - 1))
 
             ReloadMemberList()
 
@@ -263,50 +263,50 @@ NextSelection:
     Private Sub OnItemCheck(sender As Object, e As ItemCheckEventArgs)
         ' The list is being filled from the file, so check changes must not be written back.
         If _isLoading = True Then Exit Sub
-        Dim processIndex, otherProcess, assignedCount, processNumber, groupNumber, slotIndex, position, shiftIndex, groupIndex As Integer
-        Dim nextSlot, processName As String
-        Dim storedGroup As Integer
+        Dim calendarIndex, otherCalendar, assignedCount, calendarNumber, userNumber, slotIndex, position, shiftIndex, userIndex As Integer
+        Dim nextSlot, calendarName As String
+        Dim storedUser As Integer
         Dim sectionName, keyName, keyValue, shiftedValue As String
 
-        Dim processText As String = CalendarListBox.Text
+        Dim calendarText As String = CalendarListBox.Text
 
-        processIndex = 0
+        calendarIndex = 0
 
-        For processNumber = 1 To CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452)), Integer)
-            processName = String.Empty
-            processName = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(processNumber))
+        For calendarNumber = 1 To CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452)), Integer)
+            calendarName = String.Empty
+            calendarName = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(calendarNumber))
 
-            ' Process names are matched here without regard to case. If no name matches,
-            ' processIndex stays 0.
-            If UCase(processText) = UCase(processName) Then
-                processIndex = processNumber
+            ' Calendar names are matched here without regard to case. If no name matches,
+            ' calendarIndex stays 0.
+            If UCase(calendarText) = UCase(calendarName) Then
+                calendarIndex = calendarNumber
                 Exit For
             End If
         Next
 
-        assignedCount = CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522074) & processIndex), Integer)
+        assignedCount = CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522074) & calendarIndex), Integer)
 
-        Dim selectedGroup As String = MemberListBox.Text
+        Dim selectedUser As String = MemberListBox.Text
 
-        Dim groupCount As Integer = CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522058)), Integer)
-        groupIndex = 0
+        Dim userCount As Integer = CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522058)), Integer)
+        userIndex = 0
 
-        For groupNumber = 1 To groupCount
-            If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), CStr(groupNumber)) = selectedGroup Then
-                groupIndex = groupNumber
+        For userNumber = 1 To userCount
+            If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), CStr(userNumber)) = selectedUser Then
+                userIndex = userNumber
                 Exit For
             End If
         Next
 
         If e.NewValue = CheckState.Checked Then
-            '******Make sure that groups don't double up. An item should not postioned twice.
-            For otherProcess = 1 To CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452)), Integer)
-                Dim otherCount As Integer = CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522074) & otherProcess), Integer)
-                storedGroup = 0
+            '******Make sure that users don't double up. An item should not postioned twice.
+            For otherCalendar = 1 To CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452)), Integer)
+                Dim otherCount As Integer = CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522074) & otherCalendar), Integer)
+                storedUser = 0
                 For slotIndex = 1 To otherCount
-                    storedGroup = CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522074) & otherProcess, CStr(slotIndex)), Integer)
-                    If groupIndex = storedGroup Then
-                        sectionName = ResourceStrings.GetString(-733522074) & otherProcess
+                    storedUser = CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522074) & otherCalendar, CStr(slotIndex)), Integer)
+                    If userIndex = storedUser Then
+                        sectionName = ResourceStrings.GetString(-733522074) & otherCalendar
                         keyName = CStr(slotIndex)
                         keyValue = Nothing
                         WritePrivateProfileStringA(sectionName, keyName, keyValue, _iniPath)
@@ -315,23 +315,23 @@ NextSelection:
             Next
             'end of doubling up
 
-            IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522074) & processIndex, CStr(assignedCount + 1), CStr(groupIndex))
+            IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522074) & calendarIndex, CStr(assignedCount + 1), CStr(userIndex))
             ' The count is raised only after the new key is written, so the count never points
             ' past the last written slot.
-            IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522074) & processIndex, CStr(assignedCount + 1))
+            IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522074) & calendarIndex, CStr(assignedCount + 1))
 
         End If
 
         If e.NewValue = CheckState.Unchecked Then
             position = 0
             For slotIndex = 1 To assignedCount
-                If CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522074) & processIndex, CStr(slotIndex)), Integer) = groupIndex Then
+                If CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522074) & calendarIndex, CStr(slotIndex)), Integer) = userIndex Then
                     position = slotIndex
                     Exit For
                 End If
             Next
 
-            ' Nothing is shifted or recounted when the group is not in this process's assignments.
+            ' Nothing is shifted or recounted when the user is not in this calendar's assignments.
             If position > 0 Then
                 ' nextSlot is a String, so it is converted through Double for each increment.
                 nextSlot = CStr(position)
@@ -339,13 +339,13 @@ NextSelection:
                 ' it is rewritten at nextSlot. Example: slots 1=5, 2=7, 3=9 with 7 unchecked
                 ' (position 2) gives 1=5, 2=9, and nextSlot ends at 3.
                 For shiftIndex = position To assignedCount
-                    shiftedValue = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522074) & processIndex, CStr(shiftIndex + 1))
+                    shiftedValue = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522074) & calendarIndex, CStr(shiftIndex + 1))
 
-                    sectionName = ResourceStrings.GetString(-733522074) & processIndex : keyName = CStr(shiftIndex + 1) : keyValue = Nothing
+                    sectionName = ResourceStrings.GetString(-733522074) & calendarIndex : keyName = CStr(shiftIndex + 1) : keyValue = Nothing
                     WritePrivateProfileStringA(sectionName, keyName, keyValue, _iniPath)
 
                     If CType(shiftedValue, Double) > 0 Then
-                        IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522074) & processIndex, nextSlot, shiftedValue)
+                        IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522074) & calendarIndex, nextSlot, shiftedValue)
                         nextSlot = CStr(CType(nextSlot, Double) + 1)
                     End If
                 Next
@@ -353,10 +353,10 @@ NextSelection:
                 ' Deletes the key at the old count. When the unchecked entry was the last one,
                 ' nothing was shifted onto it, so only this line removes it. Example: count 3 with
                 ' position 3 leaves slots 1 and 2, and the count becomes 2.
-                sectionName = ResourceStrings.GetString(-733522074) & processIndex : keyName = CStr(assignedCount) : keyValue = Nothing
+                sectionName = ResourceStrings.GetString(-733522074) & calendarIndex : keyName = CStr(assignedCount) : keyValue = Nothing
                 WritePrivateProfileStringA(sectionName, keyName, keyValue, _iniPath)
 
-                If position > 0 Then IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522074) & processIndex, CStr(CType(nextSlot, Double) - 1))
+                If position > 0 Then IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522074) & calendarIndex, CStr(CType(nextSlot, Double) - 1))
 
             End If
         End If
