@@ -92,7 +92,7 @@ Partial Public NotInheritable Class SettingsForm
 
             ' The reload runs only after _checkedIndexes is rebuilt. With no selection, the
             ' indexes stay cleared and nothing is reloaded.
-            Call ReloadCalendarList()
+            ReloadCalendarList()
         End If
     End Sub
 

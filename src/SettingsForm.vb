@@ -13,7 +13,7 @@ Partial Public NotInheritable Class SettingsForm
         If UserListBox.SelectedIndex >= 0 Then
 
             Dim userIndex, calendarIndex, slotIndex, listIndex, memberIndex, selectedIndex As Integer
-            Dim calendarCountText, sectionName, keyName, keyValue As String
+            Dim calendarCountText As String
             Dim storedUser As Integer
 
             ' The loop is 1-based, while SelectedItems is 0-based, hence selectedIndex - 1.
@@ -24,8 +24,7 @@ Partial Public NotInheritable Class SettingsForm
                     For userIndex = 1 To CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522058)), Integer)
                         If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), CStr(userIndex)) = UserListBox.SelectedItems(selectedIndex - 1) Then
 
-                            sectionName = ResourceStrings.GetString(-733522139) : keyName = CStr(userIndex) : keyValue = Nothing
-                            WritePrivateProfileStringA(sectionName, keyName, keyValue, _iniPath)
+                            WritePrivateProfileStringA(ResourceStrings.GetString(-733522139), CStr(userIndex), Nothing, _iniPath)
 
                             calendarCountText = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452))
 
@@ -39,10 +38,8 @@ Partial Public NotInheritable Class SettingsForm
                                     storedUser = CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522074) & calendarIndex, CStr(slotIndex)), Integer)
 
                                     If userIndex = storedUser Then
-                                        sectionName = ResourceStrings.GetString(-733522074) & calendarIndex : keyName = CStr(slotIndex) : keyValue = Nothing
-
                                         '***Remove the user
-                                        WritePrivateProfileStringA(sectionName, keyName, keyValue, _iniPath)
+                                        WritePrivateProfileStringA(ResourceStrings.GetString(-733522074) & calendarIndex, CStr(slotIndex), Nothing, _iniPath)
                                     End If
                                 Next
                             Next
@@ -55,8 +52,7 @@ Partial Public NotInheritable Class SettingsForm
                                 For memberIndex = 1 To CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522151) & listIndex), Integer)
                                     If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & listIndex, CStr(memberIndex)) = userIndex Then
 
-                                        sectionName = ResourceStrings.GetString(-733522169) & listIndex : keyName = CStr(memberIndex) : keyValue = Nothing
-                                        WritePrivateProfileStringA(sectionName, keyName, keyValue, _iniPath)
+                                        WritePrivateProfileStringA(ResourceStrings.GetString(-733522169) & listIndex, CStr(memberIndex), Nothing, _iniPath)
 
                                     End If
                                 Next
@@ -193,9 +189,7 @@ NextSelection:
 
                 If IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522139), userKey) = MemberListBox.Text Then
 
-                    Dim str1, str2, str3 As String
-                    str1 = ResourceStrings.GetString(-733522169) & calendarIndex : str2 = CStr(slotIndex) : str3 = Nothing
-                    WritePrivateProfileStringA(str1, str2, str3, _iniPath)
+                    WritePrivateProfileStringA(ResourceStrings.GetString(-733522169) & calendarIndex, CStr(slotIndex), Nothing, _iniPath)
 
                     ' After Exit For, userKey keeps the matched user's number, which the next
                     ' loop looks up in the assignment section.
@@ -214,17 +208,14 @@ NextSelection:
 
             ' The assignment key is deleted only when the user was found there.
             If position > 0 Then
-                Dim strA, strB, strC As String
-                strA = ResourceStrings.GetString(-733522074) & calendarIndex : strB = CStr(position) : strC = Nothing
-                WritePrivateProfileStringA(strA, strB, strC, _iniPath)
+                WritePrivateProfileStringA(ResourceStrings.GetString(-733522074) & calendarIndex, CStr(position), Nothing, _iniPath)
             End If
 
             nextSlot = 1
             For slotIndex = 1 To memberCount
                 userKey = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & calendarIndex, CStr(slotIndex))
 
-                If userKey = String.Empty Then
-                Else
+                If userKey <> String.Empty Then
                     IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & calendarIndex, CStr(nextSlot), userKey)
 
                     If slotIndex <> nextSlot Then IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522169) & calendarIndex, CStr(slotIndex), Nothing)
@@ -264,16 +255,16 @@ NextSelection:
         ' The list is being filled from the file, so check changes must not be written back.
         If _isLoading = True Then Exit Sub
         Dim calendarIndex, otherCalendar, assignedCount, calendarNumber, userNumber, slotIndex, position, shiftIndex, userIndex As Integer
-        Dim nextSlot, calendarName As String
+        Dim nextSlot As Integer
+        Dim calendarName As String
         Dim storedUser As Integer
-        Dim sectionName, keyName, keyValue, shiftedValue As String
+        Dim shiftedValue As String
 
         Dim calendarText As String = CalendarListBox.Text
 
         calendarIndex = 0
 
         For calendarNumber = 1 To CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522452)), Integer)
-            calendarName = String.Empty
             calendarName = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522230), CStr(calendarNumber))
 
             ' Calendar names are matched here without regard to case. If no name matches,
@@ -306,10 +297,7 @@ NextSelection:
                 For slotIndex = 1 To otherCount
                     storedUser = CType(IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522074) & otherCalendar, CStr(slotIndex)), Integer)
                     If userIndex = storedUser Then
-                        sectionName = ResourceStrings.GetString(-733522074) & otherCalendar
-                        keyName = CStr(slotIndex)
-                        keyValue = Nothing
-                        WritePrivateProfileStringA(sectionName, keyName, keyValue, _iniPath)
+                        WritePrivateProfileStringA(ResourceStrings.GetString(-733522074) & otherCalendar, CStr(slotIndex), Nothing, _iniPath)
                     End If
                 Next
             Next
@@ -333,30 +321,27 @@ NextSelection:
 
             ' Nothing is shifted or recounted when the user is not in this calendar's assignments.
             If position > 0 Then
-                ' nextSlot is a String, so it is converted through Double for each increment.
-                nextSlot = CStr(position)
+                nextSlot = position
                 ' Shifts every later entry down by one. Each entry is read, its key deleted, and
                 ' it is rewritten at nextSlot. Example: slots 1=5, 2=7, 3=9 with 7 unchecked
                 ' (position 2) gives 1=5, 2=9, and nextSlot ends at 3.
                 For shiftIndex = position To assignedCount
                     shiftedValue = IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522074) & calendarIndex, CStr(shiftIndex + 1))
 
-                    sectionName = ResourceStrings.GetString(-733522074) & calendarIndex : keyName = CStr(shiftIndex + 1) : keyValue = Nothing
-                    WritePrivateProfileStringA(sectionName, keyName, keyValue, _iniPath)
+                    WritePrivateProfileStringA(ResourceStrings.GetString(-733522074) & calendarIndex, CStr(shiftIndex + 1), Nothing, _iniPath)
 
                     If CType(shiftedValue, Double) > 0 Then
-                        IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522074) & calendarIndex, nextSlot, shiftedValue)
-                        nextSlot = CStr(CType(nextSlot, Double) + 1)
+                        IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522074) & calendarIndex, CStr(nextSlot), shiftedValue)
+                        nextSlot = nextSlot + 1
                     End If
                 Next
 
                 ' Deletes the key at the old count. When the unchecked entry was the last one,
                 ' nothing was shifted onto it, so only this line removes it. Example: count 3 with
                 ' position 3 leaves slots 1 and 2, and the count becomes 2.
-                sectionName = ResourceStrings.GetString(-733522074) & calendarIndex : keyName = CStr(assignedCount) : keyValue = Nothing
-                WritePrivateProfileStringA(sectionName, keyName, keyValue, _iniPath)
+                WritePrivateProfileStringA(ResourceStrings.GetString(-733522074) & calendarIndex, CStr(assignedCount), Nothing, _iniPath)
 
-                If position > 0 Then IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522074) & calendarIndex, CStr(CType(nextSlot, Double) - 1))
+                If position > 0 Then IniFile.IniValue(_iniPath, ResourceStrings.GetString(-733522438), ResourceStrings.GetString(-733522074) & calendarIndex, CStr(nextSlot - 1))
 
             End If
         End If
@@ -394,8 +379,6 @@ NextSelection:
         Dim selectedText As String
 
         ReloadMemberList()
-
-        selectedText = String.Empty
 
         selectedText = CalendarListBox.Text
 
