@@ -396,7 +396,7 @@ Partial Public Class Form1
 
     Private Sub TextBox4_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox4.KeyPress
         'find if the enter key was pressed
-        If e.KeyChar = ChrW(13) Then
+        If e.KeyChar = ControlChars.Cr Then
             Button3_Click(Me, Nothing)
         End If
     End Sub
@@ -408,7 +408,7 @@ Partial Public Class Form1
 
     Private Sub TextBox1_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
         'find if the enter key was pressed
-        If e.KeyChar = ChrW(13) Then
+        If e.KeyChar = ControlChars.Cr Then
             Button1_Click(Me, Nothing)
         End If
     End Sub

@@ -479,7 +479,7 @@ Partial Public Class Form1
             If Not results Is Nothing Then
                 Dim serviceBindingInformation As DirectoryEntry = results.GetDirectoryEntry
                 scpUrl = serviceBindingInformation.Properties("serviceBindingInformation").Value.ToString()
-                MsgBox("The Autodiscover URL from the SCP in the AD is : " & Chr(10) & scpUrl)
+                MsgBox("The Autodiscover URL from the SCP in the AD is : " & ControlChars.Lf & scpUrl)
                 serviceBindingInformation.Dispose()
             Else
                 MsgBox("No SCP found in the AD!!")

@@ -349,8 +349,7 @@ NextSelection:
     End Sub
 
     Private Sub OnNewUserKeyPress(sender As Object, e As KeyPressEventArgs)
-        ' Chr(13) is the Enter key.
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = ControlChars.Cr Then
 
             AddUser(Me, Nothing)
 
@@ -367,7 +366,7 @@ NextSelection:
     End Sub
 
     Private Sub OnNewCalendarKeyPress(sender As Object, e As KeyPressEventArgs)
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = ControlChars.Cr Then
 
             AddCalendar(Me, Nothing)
 
