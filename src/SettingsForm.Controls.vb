@@ -9,7 +9,7 @@ Partial Public NotInheritable Class SettingsForm
 #Region "Controls"
 
     ' The controls InitializeComponent creates. Twelve of them already have a backing field in
-    ' SettingsForm.2.Designer.vb; a WithEvents field of the same name would clash with it, so those
+    ' SettingsForm.Fields.vb; a WithEvents field of the same name would clash with it, so those
     ' are properties over that field.
 
     Friend WithEvents ReportGroupBox As System.Windows.Forms.GroupBox
