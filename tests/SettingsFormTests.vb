@@ -4,9 +4,9 @@ Imports WindowsApplication1
 Imports Ews = Microsoft.Exchange.WebServices.Data
 
 ''' <summary>
-''' SettingsForm's jobs (issue 7), each done the way a user does it. Its INI names, file names and
-''' messages are hidden strings; the ResourceStrings stand-in gives each its own number, so the
-''' tests read the config under those numbers. The comments name the role (../shared/SETTINGSFORM.md).
+''' SettingsForm's jobs, each done the way a user does it. Its INI names, file names and messages
+''' are hidden strings; the ResourceStrings stand-in gives each its own number, so the tests read
+''' the config under those numbers. The comments name the role.
 ''' </summary>
 Public Class SettingsFormTests
 
@@ -66,7 +66,7 @@ Public Class SettingsFormTests
         Return False
     End Function
 
-    ' 1. Open, and browse for another config.
+    ' Open, and browse for another config.
     <Fact>
     Public Sub OpenLoadsEverySettingAndBrowseStopsAtItsFilter()
         Dim config As String = TwoCalendars("[" & Admin & "]", "-733522600=gcadmin@example.com", "-733522551=pw",
@@ -100,7 +100,7 @@ Public Class SettingsFormTests
         End Using
     End Sub
 
-    ' 2. Credentials.
+    ' Credentials.
     <Fact>
     Public Sub CredentialsAreSavedOnLeavingTheirBoxesAndReadBack()
         Dim config As String = NewConfig()
@@ -117,7 +117,7 @@ Public Class SettingsFormTests
         End Using
     End Sub
 
-    ' 3. Add a calendar (Exchange) and delete calendars.
+    ' Add a calendar (Exchange) and delete calendars.
     <Fact>
     Public Sub AddACalendarExchangeAcceptsThenDeleteCalendars()
         NewStore()
@@ -154,7 +154,7 @@ Public Class SettingsFormTests
         End Using
     End Sub
 
-    ' 4. Add users, delete several at once.
+    ' Add users, delete several at once.
     <Fact>
     Public Sub AddUsersCompactsThenDeletesSeveralSelectedAtOnce()
         Dim config As String = TwoCalendars("[general]", "groupcount=2", "[groups]", "2=team@example.com")
@@ -182,7 +182,7 @@ Public Class SettingsFormTests
         End Using
     End Sub
 
-    ' 5. Select a calendar, select a user.
+    ' Select a calendar, select a user.
     <Fact>
     Public Sub ACalendarShowsMembersNameAndSettingsAUserItsCalendarsAndInfo()
         Dim config As String = TwoCalendars("[" & StaffName & "]", "-733521387=secret", "-733521186=" & Yes, "[-733519935]", "1=desk 4")
@@ -205,7 +205,7 @@ Public Class SettingsFormTests
         End Using
     End Sub
 
-    ' 6. Members: add the selected users, remove one, tick and untick shares.
+    ' Members: add the selected users, remove one, tick and untick shares.
     <Fact>
     Public Sub MembersAreAddedRemovedAndTheirSharesTickedWithSlotsPacked()
         Dim config As String = NewConfig("[" & Idx & "]", CalCount & "=1", UserCount & "=3", MemberCount & "1=3", Share & "1=2",
@@ -239,7 +239,7 @@ Public Class SettingsFormTests
         End Using
     End Sub
 
-    ' 7. Per-calendar settings.
+    ' Per-calendar settings.
     <Fact>
     Public Sub PerCalendarSettingsAreSavedUnderItsShortName()
         Dim config As String = NewConfig("[" & Idx & "]", CalCount & "=1", "[" & Cals & "]", "1=" & Staff)
@@ -277,7 +277,7 @@ Public Class SettingsFormTests
         End Using
     End Sub
 
-    ' 8. Private-appointment mode, its subject text, and logging.
+    ' Private-appointment mode, its subject text, and logging.
     <Fact>
     Public Sub PrivateModeSubjectTextAndLoggingAreSavedAndLoadedWithoutWriting()
         Dim config As String = NewConfig("[-733523257]", "-733523159=" & Yes, "-733523074=Busy", "[-733520996]", "-733521010=-733520905")
@@ -297,7 +297,7 @@ Public Class SettingsFormTests
         End Using
     End Sub
 
-    ' 9. Import.
+    ' Import.
     <Fact>
     Public Sub ImportStartsAndStopsWritesTheSelectedUsersAndShowsTheServiceCounts()
         Dim config As String = TwoCalendars()
@@ -331,7 +331,7 @@ Public Class SettingsFormTests
         End Using
     End Sub
 
-    ' 10. Global settings, and what RefreshTimer shows.
+    ' Global settings, and what RefreshTimer shows.
     <Fact>
     Public Sub GlobalSettingsAreSavedAndReadBackAndRefreshTimerShowsTheCounts()
         Dim config As String = TwoCalendars()
@@ -359,7 +359,7 @@ Public Class SettingsFormTests
         End Using
     End Sub
 
-    ' 11. Exchange: test appointment, mailbox check, contact groups.
+    ' Exchange: test appointment, mailbox check, contact groups.
     <Fact>
     Public Sub ExchangeAppointmentMailboxCheckAndContactGroupsGoAsFarAsTheHiddenNamesLet()
         Dim store As String = NewStore()
@@ -401,7 +401,7 @@ Public Class SettingsFormTests
         End Using
     End Sub
 
-    ' 12. Export, and the per-calendar config file.
+    ' Export, and the per-calendar config file.
     <Fact>
     Public Sub ExportWritesBothListsAndTheCalendarFileIsMadeFromItsTemplate()
         Dim config As String = TwoCalendars()
@@ -427,7 +427,7 @@ Public Class SettingsFormTests
         End Using
     End Sub
 
-    ' 13. Help, width, directory lookup.
+    ' Help, width, directory lookup.
     <Fact>
     Public Sub HelpButtonsShowTheirTextWidthTogglesAndTheDirectoryLookupEndsInItsError()
         Using form As SettingsForm = Open(NewConfig()), closer As New ModalCloser()
